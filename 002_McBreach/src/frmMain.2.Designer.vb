@@ -1,0 +1,53 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblProgMax As System.Windows.Forms.Label
+    Friend WithEvents lblProgMin As System.Windows.Forms.Label
+    Friend WithEvents lblStdDevSymbol As System.Windows.Forms.Label
+    Friend WithEvents lblMeanSymbol As System.Windows.Forms.Label
+    Friend WithEvents txtElPipeStdDev As System.Windows.Forms.TextBox
+    Friend WithEvents txtElPipeMax As System.Windows.Forms.TextBox
+    Friend WithEvents txtElPipeMean As System.Windows.Forms.TextBox
+    Friend WithEvents txtCPipeMax As System.Windows.Forms.TextBox
+    Friend WithEvents txtCPipeStdDev As System.Windows.Forms.TextBox
+    Friend WithEvents txtCPipeMean As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents lblStdDev As System.Windows.Forms.Label
+    Friend WithEvents lblMean As System.Windows.Forms.Label
+    Public WithEvents _picSection_3 As System.Windows.Forms.PictureBox
+    Friend WithEvents lblMaxUnits As System.Windows.Forms.Label
+    Friend WithEvents lblMinUnits As System.Windows.Forms.Label
+    Friend WithEvents lblMaximum As System.Windows.Forms.Label
+    Friend WithEvents lblMinimum As System.Windows.Forms.Label
+    Friend WithEvents txtBMax As System.Windows.Forms.TextBox
+    Friend WithEvents txtProgMax As System.Windows.Forms.TextBox
+    Friend WithEvents txtCdMax As System.Windows.Forms.TextBox
+    Friend WithEvents txtInitMax As System.Windows.Forms.TextBox
+    Friend WithEvents txtTfMax As System.Windows.Forms.TextBox
+    Friend WithEvents txtRSSMax As System.Windows.Forms.TextBox
+    Friend WithEvents txtLSSMax As System.Windows.Forms.TextBox
+    Friend WithEvents txtInvMax As System.Windows.Forms.TextBox
+    Friend WithEvents txtBStdDev As System.Windows.Forms.TextBox
+    Friend WithEvents txtBMean As System.Windows.Forms.TextBox
+    Friend WithEvents txtInvStdDev As System.Windows.Forms.TextBox
+    Friend WithEvents txtInvMean As System.Windows.Forms.TextBox
+    Friend WithEvents txtLSSStdDev As System.Windows.Forms.TextBox
+    Friend WithEvents txtLSSMean As System.Windows.Forms.TextBox
+    Friend WithEvents txtRSSStdDev As System.Windows.Forms.TextBox
+    Friend WithEvents txtRSSMean As System.Windows.Forms.TextBox
+    Friend WithEvents txtTfStdDev As System.Windows.Forms.TextBox
+    Friend WithEvents txtTfMean As System.Windows.Forms.TextBox
+    Friend WithEvents txtInitStdDev As System.Windows.Forms.TextBox
+    Friend WithEvents txtInitMean As System.Windows.Forms.TextBox
+    Friend WithEvents txtCdStdDev As System.Windows.Forms.TextBox
+    Friend WithEvents txtCdMean As System.Windows.Forms.TextBox
+    Friend WithEvents txtProgStdDev As System.Windows.Forms.TextBox
+    Friend WithEvents txtProgMean As System.Windows.Forms.TextBox
+    Friend WithEvents lblValue As System.Windows.Forms.Label
+    Friend WithEvents txtCdValue As System.Windows.Forms.TextBox
+    Friend WithEvents txtInitValue As System.Windows.Forms.TextBox
+    Friend WithEvents txtTfValue As System.Windows.Forms.TextBox
+    Friend WithEvents txtRSSValue As System.Windows.Forms.TextBox
+    Friend WithEvents cboProgTypes As System.Windows.Forms.ComboBox
+End Class

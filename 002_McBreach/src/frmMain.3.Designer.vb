@@ -1,0 +1,56 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtElPipeMin As TextBox
+    Friend WithEvents txtCPipeMin As TextBox
+    Friend WithEvents txtCPipeValue As TextBox
+    Friend WithEvents txtElPipeValue As TextBox
+    Friend WithEvents txtLSSValue As TextBox
+    Friend WithEvents txtInvValue As TextBox
+    Friend WithEvents txtBValue As TextBox
+    Friend WithEvents txtBMin As TextBox
+    Friend WithEvents txtProgMin As TextBox
+    Friend WithEvents txtCdMin As TextBox
+    Friend WithEvents txtInitMin As TextBox
+    Friend WithEvents txtTfMin As TextBox
+    Friend WithEvents txtRSSMin As TextBox
+    Friend WithEvents txtLSSMin As TextBox
+    Friend WithEvents txtInvMin As TextBox
+    Friend WithEvents lblMcBreachProject As Label
+    Friend WithEvents btnSampleInputFile As Button
+    Friend WithEvents lblUnitSystem As Label
+    Friend WithEvents tabParam As TabControl
+    Friend WithEvents TabPage0 As TabPage
+    Friend WithEvents lblDistributionInv As Label
+    Friend WithEvents lblProbModeInv As Label
+    Friend WithEvents cboDistributionInv As ComboBox
+    Friend WithEvents cboProbModeInv As ComboBox
+    Friend WithEvents TabPage1 As TabPage
+    Friend WithEvents lblDistributionB As Label
+    Friend WithEvents lblProbModeB As Label
+    Friend WithEvents cboDistributionB As ComboBox
+    Friend WithEvents cboProbModeB As ComboBox
+    Friend WithEvents TabPage2 As TabPage
+    Friend WithEvents lblDistributionLSS As Label
+    Friend WithEvents lblProbModeSS As Label
+    Friend WithEvents cboDistributionLSS As ComboBox
+    Friend WithEvents cboProbModeLSS As ComboBox
+    Friend WithEvents TabPage3 As TabPage
+    Friend WithEvents lblDistributionRSS As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents cboDistributionRSS As ComboBox
+    Friend WithEvents cboProbModeRSS As ComboBox
+    Friend WithEvents TabPage4 As TabPage
+    Friend WithEvents lblDistributionTf As Label
+    Friend WithEvents lblProbModeTf As Label
+    Friend WithEvents cboDistributionTf As ComboBox
+    Friend WithEvents cboProbModeTf As ComboBox
+    Friend WithEvents TabPage5 As TabPage
+    Friend WithEvents lblDistributionInit As Label
+    Friend WithEvents lblProbModeInit As Label
+    Friend WithEvents cboDistributionInit As ComboBox
+    Friend WithEvents cboProbModeInit As ComboBox
+    Friend WithEvents TabPage6 As TabPage
+    Friend WithEvents lblDistributionCd As Label
+    Friend WithEvents lblProbModeCd As Label
+End Class

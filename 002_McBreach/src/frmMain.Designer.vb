@@ -1,0 +1,54 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip1 As MenuStrip
+    Friend WithEvents FileToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents mnuNew As ToolStripMenuItem
+    Friend WithEvents mnuOpen As ToolStripMenuItem
+    Friend WithEvents mnuSave As ToolStripMenuItem
+    Friend WithEvents mnuSaveAs As ToolStripMenuItem
+    Friend WithEvents mnuQuit As ToolStripMenuItem
+    Friend WithEvents OptionsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents mnuUnits As ToolStripMenuItem
+    Friend WithEvents mnuSIUnits As ToolStripMenuItem
+    Friend WithEvents mnuUSUnits As ToolStripMenuItem
+    Friend WithEvents mnuOpenLastProject As ToolStripMenuItem
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents mnuShowHECRASWhileComputing As ToolStripMenuItem
+    Friend WithEvents mnuComputeSampleOnly As ToolStripMenuItem
+    Friend WithEvents mnuLimitPipingEl As ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents UsersManualToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As ToolStripSeparator
+    Friend WithEvents OutputToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PlotsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PeakFlowDistributionToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As ToolStripSeparator
+    Friend WithEvents InflowHydrographToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PeakFlowExceedanceToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents btnNew As ToolStripButton
+    Friend WithEvents btnOpen As ToolStripButton
+    Friend WithEvents btnSave As ToolStripButton
+    Friend WithEvents btnSaveAs As ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents btnSDHelp As ToolStripButton
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents lblStatus As Label
+    Friend WithEvents grpFileInfo As GroupBox
+    Friend WithEvents cboDam As ComboBox
+    Friend WithEvents btnOpenRAS As Button
+    Friend WithEvents cboRasPlan As ComboBox
+    Friend WithEvents lblRasProject As Label
+    Friend WithEvents lblDam As Label
+    Friend WithEvents lblPlan As Label
+    Friend WithEvents lblProject As Label
+    Friend WithEvents cboSampleMethod As ComboBox
+    Friend WithEvents lstSampleFile As ListBox
+    Friend WithEvents lblSampleMethod As Label
+    Friend WithEvents lblSampleInputFile As Label
+    Friend WithEvents grpDistribution As GroupBox
+    Friend WithEvents chkMultOfHeight As CheckBox
+    Friend WithEvents chkErosionRate As CheckBox
+End Class
