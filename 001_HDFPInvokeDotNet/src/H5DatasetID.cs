@@ -51,6 +51,15 @@ namespace HDFPInvokeDotNet
             return di;
         }
 
+        /// <summary>
+        /// Opens the dataset with its type and space, which every writer uses. datasetAccess is the
+        /// chunk-cache size in bytes; zero keeps the library default.
+        /// </summary>
+        public static H5DatasetID Open(long FileId, string datasetName, bool needCreatePropertyList = false, int datasetAccess = 0)
+        {
+            return Open(FileId, datasetName, true, true, needCreatePropertyList, datasetAccess);
+        }
+
         private void SetChunkSize(int sizeInBytes, int numSlots = 511)
         {
             // The last argument, 1.0, is the preemption weight: fully read or written chunks are
@@ -115,6 +124,20 @@ namespace HDFPInvokeDotNet
         public static void CreateExtendible(H5Reader reader, string datasetName, Type type, ulong[] chunking, int setSize = 0)
         {
             CreateExtendible(reader.H5FileID, datasetName, type, chunking, setSize);
+        }
+
+        /// <summary>
+        /// Float and double elements never written read back as NaN; other types keep the
+        /// library's zero fill.
+        /// </summary>
+        private static unsafe void SetDefaultFillValue(Type type, long dcpl, long typeId)
+        {
+            float nanF = float.NaN;
+            double nanD = double.NaN;
+            if (type == typeof(float))
+                H5P.set_fill_value(dcpl, typeId, (IntPtr)(&nanF));
+            else if (type == typeof(double))
+                H5P.set_fill_value(dcpl, typeId, (IntPtr)(&nanD));
         }
 
         public static H5DatasetID CreateCompound(long fileId, string datasetName, CompoundTypeDefinition compoundType, ulong[] chunking)

@@ -6,6 +6,7 @@ using System.Text;
 using System.Diagnostics;
 using System.IO;
 using System.Runtime.CompilerServices;
+using System.Runtime.InteropServices;
 using HDF.PInvoke;
 
 namespace HDFPInvokeDotNet
@@ -267,7 +268,7 @@ namespace HDFPInvokeDotNet
 			{
 				T[,,] values = null;
 				h5r.ReadAttribute<T>(Root, name, ref values);
-				h5w.WriteAttribute<T[,,]>(Root, name, values);
+				h5w.WriteAttribute<T>(Root, name, values);
 			}
 			else
 			{
@@ -286,8 +287,7 @@ namespace HDFPInvokeDotNet
 			try
 			{
 				using(H5Reader h5r = new H5Reader(filename))
-				{}
-				return true;
+					return h5r.FileId >= 0;
 			}
 			catch(Exception e)
 			{
@@ -915,6 +915,7 @@ namespace HDFPInvokeDotNet
 				if(attrType.IsArray)
 				{
 					nDims = attrType.GetArrayRank();
+					attrType = attrType.GetElementType();
 				}
 				
 				// Scalar types outside this list are left out of the result.
@@ -1822,11 +1823,11 @@ namespace HDFPInvokeDotNet
 			if (startElements == null || numElements == null || startElements.Count != numElements.Count)
 				throw new ArgumentException("StartElements/NumElements are invalid.");
 
-			this.DatasetPreCheck<string>(datasetName);
+			this.DatasetPreCheck<T>(datasetName);
 
 			using(H5DatasetID dataset = H5DatasetID.Open(FileId, datasetName, true, true, false, 0))
 			{
-				this.DatasetIntegrityCheck<string>(dataset, 1);
+				this.DatasetIntegrityCheck<T>(dataset, 1);
 
 				UInt64[] size = GetDimensions(dataset.SpaceId);
 				if ((_log & Log.SafetyChecks) > 0)
@@ -1839,9 +1840,7 @@ namespace HDFPInvokeDotNet
 					}
 				}
 
-				// Counts come before starts in this call, which is the reverse of this method's
-				// arguments.
-				using (H5HyperslabID hyperslab = H5HyperslabID.CreateComplexElements(numElements, startElements, size, dataset.SpaceId))
+				using (H5HyperslabID hyperslab = H5HyperslabID.CreateComplexElements(startElements, numElements, size, dataset.SpaceId))
 				{
 					this.RedimIfNecessary<T>(ref values, hyperslab.Dimensions);
 					H5DReadInternal(dataset.DatasetId, dataset.DataType.TypeId,
@@ -2063,6 +2062,27 @@ namespace HDFPInvokeDotNet
 			throw new NotSupportedException();
 		}
 
+		protected void H5ReadWriteInternal<T>(T[,] buffer, Action<IntPtr> H5ReadWriteAction)
+		{
+			H5ReadWritePinned(buffer, H5ReadWriteAction);
+		}
+
+		protected void H5ReadWriteInternal<T>(T[,,] buffer, Action<IntPtr> H5ReadWriteAction)
+		{
+			H5ReadWritePinned(buffer, H5ReadWriteAction);
+		}
+
+		/// <summary>
+		/// A 2-D or 3-D array is pinned whole: its elements lie in row-major order, as HDF5 expects.
+		/// Arrays of non-blittable elements, such as string or bool, throw ArgumentException.
+		/// </summary>
+		private static void H5ReadWritePinned(Array buffer, Action<IntPtr> H5ReadWriteAction)
+		{
+			GCHandle handle = GCHandle.Alloc(buffer, GCHandleType.Pinned);
+			try { H5ReadWriteAction(handle.AddrOfPinnedObject()); }
+			finally { handle.Free(); }
+		}
+
 		#region Attribute Helpers
 
 		private void Init<T>(ref T[] arr)
@@ -2141,6 +2161,24 @@ namespace HDFPInvokeDotNet
 					values[r, c] = enc.GetString(objString, 0, i);
 				}
 			}
+		}
+
+		/// <summary>
+		/// The string at (r, c, d) starts at byte d × strLength of row (r, c).
+		/// </summary>
+		private void ParseString(UInt64[] size, byte[,,] byteValues, int strLength, string[,,] values)
+		{
+			ASCIIEncoding enc = new ASCIIEncoding();
+			for (int r = 0; r < Convert.ToInt32(size[0]); r++)
+				for (int c = 0; c < Convert.ToInt32(size[1]); c++)
+					for (int d = 0; d < Convert.ToInt32(size[2]); d++)
+					{
+						byte[] objString = new byte[strLength];
+						int i;
+						for (i = 0; i < strLength && byteValues[r, c, d * strLength + i] != 0; i++)
+							objString[i] = byteValues[r, c, d * strLength + i];
+						values[r, c, d] = enc.GetString(objString, 0, i);
+					}
 		}
 		#endregion
 

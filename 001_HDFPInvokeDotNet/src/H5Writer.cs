@@ -192,9 +192,9 @@ namespace HDFPInvokeDotNet
         {
             // Both checks depend on the logging flags; with logging off the object is not verified
             // here.
-            if ((_log & logMode.logDebug) > 0)
+            if ((_log & Log.RecordOperation) > 0)
                 LogAttributeOperation<object>(objectName, attributeName, "WriteAttributePreCheck");
-            if ((_log & logMode.logWarn) > 0)
+            if ((_log & Log.SafetyChecks) > 0)
                 EnsureObjectExists(objectName, "WriteAttributePreCheck");
         }
         #endregion
@@ -327,6 +327,24 @@ namespace HDFPInvokeDotNet
             }
         }
 
+        public void WriteAttribute<T>(string objectName, string attributeName, T[,,] values)
+        {
+            // 3-D strings are not supported, as in the reader.
+            if (typeof(string) == typeof(T))
+                throw new NotSupportedException("3D string attributes are not supported.");
+            ThrowIfNull(values, objectName, attributeName);
+            WriteAttributePreCheck(objectName, attributeName);
+            using (H5ObjectID objHdl = new H5ObjectID(FileId, objectName))
+            {
+                DeleteAttributeIfExists(objHdl.ObjectId, attributeName);
+                ulong[] dims = new ulong[] { (ulong)values.GetLength(0), (ulong)values.GetLength(1), (ulong)values.GetLength(2) };
+                using (H5AttributeID attrHdl = H5AttributeID.Create(objHdl.ObjectId, attributeName, typeof(T), dims))
+                {
+                    H5AWriteInternal(attrHdl, values);
+                }
+            }
+        }
+
         public void DeleteAttribute(string objectName, string attributeName)
         {
             using (H5ObjectID objHdl = new H5ObjectID(FileId, objectName))
@@ -415,9 +433,9 @@ namespace HDFPInvokeDotNet
         /// <param name="callerName">Ignore - name of the calling method, filled in by the compiler</param>
         private void AppendDatasetPreCheck(string datasetName, [CallerMemberName] string callerName = "")
         {
-            // The existence check runs only when warning logging is on; otherwise a missing
+            // The existence check runs only with safety checks on; otherwise a missing
             // dataset surfaces as a failure from the open call.
-            if ((_log & logMode.logWarn) > 0)
+            if ((_log & Log.SafetyChecks) > 0)
                 EnsureDatasetExists(datasetName, callerName);
         }
 
@@ -699,10 +717,8 @@ namespace HDFPInvokeDotNet
                 CompoundFieldDefinition fieldSpec = definition.Fields[i];
                 if (type != fieldSpec.Type)
                     throw new ArgumentException("Incorrect compound type definition");
-                // A byte field is written as two bytes through Int16, so its field in the compound
-                // type is expected to be two bytes wide.
                 if (type == typeof(byte))
-                    newVal = BitConverter.GetBytes((Int16)((byte)val));
+                    newVal = new byte[] { (byte)val };
                 else if (type == typeof(Boolean))
                     newVal = BitConverter.GetBytes((Boolean)val);
                 else if (type == typeof(Int16))
@@ -1352,6 +1368,24 @@ namespace HDFPInvokeDotNet
                         bytes[i, j * setSize + l] = 0;
                 }
             }
+            return bytes;
+        }
+
+        /// <summary>
+        /// Row (i, j) is laid out as depth * setSize bytes, as the 3-D reader expects.
+        /// </summary>
+        private byte[,,] GetBytes(string[,,] values, int setSize)
+        {
+            ASCIIEncoding ascii = new ASCIIEncoding();
+            byte[,,] bytes = new byte[values.GetLength(0), values.GetLength(1), values.GetLength(2) * setSize];
+            for (int i = 0; i < values.GetLength(0); i++)
+                for (int j = 0; j < values.GetLength(1); j++)
+                    for (int k = 0; k < values.GetLength(2); k++)
+                    {
+                        byte[] str = ascii.GetBytes(values[i, j, k]);
+                        for (int l = 0; l < str.Length && l < setSize; l++)
+                            bytes[i, j, k * setSize + l] = str[l];
+                    }
             return bytes;
         }
         #endregion
