@@ -41,7 +41,7 @@ Public Class clsStringEditors
             startpath = Left(FullFileName, 3)
             nextchunk = Right(FullFileName, pathlength - 3)
             Do
-                Found = nextchunk.IndexOf("\")
+                Found = nextchunk.IndexOfAny({"\"c, IO.Path.DirectorySeparatorChar})
 
                 If Found < 0 Then
                     Exit Do
@@ -244,7 +244,7 @@ Public Class clsStringEditors
             For Repeat = 0 To Len(FullFile) - 1
                 CurrentLoc = Len(FullFile) - Repeat
                 X = Right(Left(FullFile, CurrentLoc), 1)
-                If X = "\" Then
+                If X = "\" Or X = IO.Path.DirectorySeparatorChar Then
                     PathLoc = Len(FullFile) - Repeat - 1
                     Exit For
                 End If
@@ -269,7 +269,7 @@ Public Class clsStringEditors
             For I = 0 To Len(FullFile) - 1
                 CurrentLoc = Len(FullFile) - I
                 X = Right(Left(FullFile, CurrentLoc), 1)
-                If X = "\" Then
+                If X = "\" Or X = IO.Path.DirectorySeparatorChar Then
                     PathLoc = Len(FullFile) - I - 1
                     Exit For
                 End If
@@ -292,7 +292,7 @@ Public Class clsStringEditors
             For I = 0 To Len(FullFile) - 1
                 CurrentLoc = Len(FullFile) - I
                 X = Right(Left(FullFile, CurrentLoc), 1)
-                If X = "\" Then
+                If X = "\" Or X = IO.Path.DirectorySeparatorChar Then
                     PathLoc = Len(FullFile) - I - 1
                     Exit For
                 End If

@@ -15,7 +15,7 @@ Partial Class frmMain
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents lblStdDev As System.Windows.Forms.Label
     Friend WithEvents lblMean As System.Windows.Forms.Label
-    Public WithEvents _picSection_3 As System.Windows.Forms.PictureBox
+    Public WithEvents picSection_3 As System.Windows.Forms.PictureBox
     Friend WithEvents lblMaxUnits As System.Windows.Forms.Label
     Friend WithEvents lblMinUnits As System.Windows.Forms.Label
     Friend WithEvents lblMaximum As System.Windows.Forms.Label

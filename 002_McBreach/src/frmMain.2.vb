@@ -355,6 +355,8 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub cboRasPlan_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboRasPlan.SelectedIndexChanged
+        ' PopulatePlanCombo clears the list, which selects no plan; nothing is read until one is chosen.
+        If cboRasPlan.SelectedIndex < 0 Then Exit Sub
         mStructures.McBreach.PlanSelect = cboRasPlan.Text
         ' The selected index is stored as a zero-based string. This is the same form the
         ' project-file pass stores when it matches Current Plan against the Plan File entries.

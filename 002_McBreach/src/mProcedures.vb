@@ -1788,6 +1788,93 @@ RenameErr:
         GetRSIDWithoutCommas = Trim(fields(1)) & " " & Trim(fields(2)) & " " & Trim(fields(3))
 
     End Function
+    ''' <summary>
+    ''' Reads the selected plan's geometry file into McBreach.RASData: the rivers with their reaches
+    ''' and river stations, the inline structures (type 5) with the station next downstream, the
+    ''' lateral structures (type 6) and the SA/2D connections with their storage areas. Names are
+    ''' trimmed of the padding the file may give them.
+    ''' </summary>
+    Public Sub ReadRASGeometry()
+        Dim SR As System.IO.StreamReader
+        Dim SE As New clsStringEditors
+        Dim st As String
+        Dim Key As String
+        Dim fields() As String = Nothing
+        Dim Riv, Rch As Integer
+        Dim PrevInline As Integer = -1
+
+        Try
+            SR = New System.IO.StreamReader(McBreach.RASProjectPath & McBreach.RASProjectNameNoExt & "." & McBreach.Plans(McBreach.PlanSelectID).GeomFile)
+            McBreach.RASData = New RASDataStruct
+            With McBreach.RASData
+                st = SR.ReadLine
+                While st IsNot Nothing
+                    Key = Trim(SE.TrimEqAfter(st))
+                    Select Case Key
+                        Case "River Reach", "Type RM Length L Ch R", "Connection", "Connection Up SA", "Connection Dn SA"
+                            SE.ParseString(SE.TrimEqBefore(st), fields)
+                    End Select
+                    If Key = "River Reach" Then
+                        ' A river already listed gets the new reach.
+                        For Riv = 0 To .nRiver - 1
+                            If .River(Riv).RiverName = Trim(fields(1)) Then Exit For
+                        Next
+                        If Riv = .nRiver Then
+                            ReDim Preserve .River(Riv)
+                            .River(Riv).RiverName = Trim(fields(1))
+                            .nRiver += 1
+                        End If
+                        With .River(Riv)
+                            Rch = .nReach
+                            ReDim Preserve .Reach(Rch)
+                            .Reach(Rch).ReachName = Trim(fields(2))
+                            .nReach += 1
+                        End With
+                        PrevInline = -1
+                    ElseIf Key = "Type RM Length L Ch R" Then
+                        With .River(Riv).Reach(Rch)
+                            ReDim Preserve .RS(.nRS)
+                            .RS(.nRS).Station = Trim(fields(2))
+                            .nRS += 1
+                        End With
+                        ' Stations run downstream, so the one after an inline structure is below it.
+                        If PrevInline >= 0 Then .Inline(PrevInline).DS_Station = Trim(fields(2))
+                        PrevInline = -1
+                        If Val(fields(1)) = 5 Then
+                            ReDim Preserve .Inline(.nInline)
+                            .Inline(.nInline).River = .River(Riv).RiverName
+                            .Inline(.nInline).Reach = .River(Riv).Reach(Rch).ReachName
+                            .Inline(.nInline).Station = Trim(fields(2))
+                            PrevInline = .nInline
+                            .nInline += 1
+                        ElseIf Val(fields(1)) = 6 Then
+                            ReDim Preserve .Lateral(.nLateral)
+                            .Lateral(.nLateral).River = .River(Riv).RiverName
+                            .Lateral(.nLateral).Reach = .River(Riv).Reach(Rch).ReachName
+                            .Lateral(.nLateral).Station = Trim(fields(2))
+                            .nLateral += 1
+                        End If
+                    ElseIf Key = "Connection" Then
+                        ReDim Preserve .SA2D(.nSA2D)
+                        .SA2D(.nSA2D).Name = Trim(fields(1))
+                        .nSA2D += 1
+                    ElseIf Key = "Connection Up SA" Then
+                        .SA2D(.nSA2D - 1).UpStoArea = Trim(fields(1))
+                    ElseIf Key = "Connection Dn SA" Then
+                        .SA2D(.nSA2D - 1).DnStoArea = Trim(fields(1))
+                    End If
+                    st = SR.ReadLine
+                End While
+                SR.Close()
+                ' A connection with the same area on both sides lies inside that 2D area.
+                For i As Integer = 0 To .nSA2D - 1
+                    .SA2D(i).Inside2DArea = .SA2D(i).UpStoArea = .SA2D(i).DnStoArea
+                Next
+            End With
+        Catch ex As Exception
+            MsgBox("The RAS geometry file could not be read.  " & ex.Message)
+        End Try
+    End Sub
     Public Sub SetUnitsInForms(ByVal SIUnits As Boolean)
         With frmMain
             'Probability Distributions

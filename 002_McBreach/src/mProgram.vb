@@ -10,20 +10,14 @@ Module mProgram
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
 
-        ' Start a thread for the splash screen that will run on a different thread
-
-        Dim t As New Thread(
-            Sub()
-                splashScreen = New frmSplashScreen
-                Application.Run(splashScreen)
-            End Sub)
-
-        ' Windows Forms needs a single-threaded apartment on the thread that runs the splash form.
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
+        ' The splash screen is shown on this thread: Mono's text drawing fails with a second UI thread.
+        splashScreen = New frmSplashScreen
+        splashScreen.Show()
+        splashScreen.Refresh()
 
         ' Initialize main form and build objects
-        Dim mainForm As New frmMain
+        ' The default instance is the one SetUnitsInForms and frmInflows address.
+        Dim mainForm As frmMain = frmMain
         AddHandler mainForm.Load, AddressOf mainForm_Load
 
         ' Run the main form and display
@@ -33,9 +27,7 @@ Module mProgram
 
     Private Sub mainForm_Load(ByVal sender As Object, ByVal e As EventArgs)
         If splashScreen IsNot Nothing Then
-            ' The splash form belongs to its own thread, so it is closed through Invoke on that
-            ' thread.
-            splashScreen.Invoke(Sub() splashScreen.Close())
+            splashScreen.Close()
             splashScreen.Dispose()
             splashScreen = Nothing
         End If

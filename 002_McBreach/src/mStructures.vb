@@ -1,11 +1,23 @@
+Imports System.Runtime.InteropServices
+
+''' <summary>
+''' Every type here is a Structure, so assigning one or passing it ByVal copies its fields, while
+''' array fields in the copy still point at the same array.
+''' </summary>
 Module mStructures
 #Region "Structures"
     ''' <summary>
     ''' This is the single shared project state. LoadMcBreachToMemory replaces it whole, and the
     ''' procedures read and write it directly.
+    ''' McBreach lives at module level, so every form and routine shares this one project instance;
+    ''' handing it to a ByVal parameter passes a copy.
     ''' </summary>
     Public McBreach As McBreachStruct
 
+    ''' <summary>
+    ''' Array fields start as Nothing in a new instance and must be ReDim'd before any element is
+    ''' read or written.
+    ''' </summary>
     Structure McBreachStruct
         ' Organized per input screen
         'Run Information
@@ -32,19 +44,31 @@ Module mStructures
         ''' </summary>
         Public PreservePeakFlow As Boolean
         Public WriteSampleFile As Boolean
+        Dim UseMultBreachHeight As Boolean
 
         'Dam Information
         Public DamCrestEl As Double
         Public MonolithWidth As Double
         Public RasDamID As String
+        Dim RasDamType As String
 
         'RAS Information
         Public RASProjectName As String
+        Dim RASProjectNameNoExt As String
         Public RASProjectPath As String
         Public RASProjectNamePath As String
+        Dim RASprojectTitle As String
+        Dim RasUnitSystem As String
         Public RasFlowFile As String
-        Public PlanSelect As String
-        Public PlanSelectID As String
+        Dim nPlans As Long
+        Dim PlanSelectID As String ' Internal HEC-RAS plan short identified (used to call RAS)
+        Dim PlanSelect As String ' HEC-RAS Plan Number as appears in the RAS interface E.g. P01, and V01
+        Dim PlanSelectName As String ' HEC-RAS Plan short Identifier
+        ''' <summary>
+        ''' Nothing ties nPlans to the length of Plans; whoever resizes Plans has to set nPlans as
+        ''' well.
+        ''' </summary>
+        Dim Plans() As RASPlans
         Public RASFlowFileNum As String
         Public RASPlanFileNum As String
         ''' <summary>
@@ -92,10 +116,13 @@ Module mStructures
         Public ProbFunc As String
         Public MinRange As Double
         Public MaxRange As Double
+        Dim Truncate As Boolean
         Public Mean As Double
         Public StdDev As Double
+        Dim Skew As Double
         Public Value As Double
         Public nProbClasses As Integer
+        Dim ProbClasses() As ProbabilityClasses
         ''' <summary>
         ''' Only BProbType's copies of these three fields are saved and loaded.
         ''' </summary>
@@ -143,7 +170,11 @@ Module mStructures
         ''' </summary>
         Public nInflowHydrographs As Integer
         Public InflowHydrograph() As InflowHydrographStruct
+        ''' <summary>
+        ''' SelectedHydrograph defaults to 0 and is not checked against nInflowHydrographs here.
+        ''' </summary>
         Public SelectedHydrograph As Integer
+        Dim TransformedHydrograph() As InflowHydrographStruct
         Public SelectedHydrographName As String
         Public UseFlowMultiplier As Boolean
         Public FlowMode As Integer
@@ -193,7 +224,28 @@ Module mStructures
         Public nPeakQ As Integer
         Public PeakQ() As Double
         Public PeakStage() As Single
+        ''' <summary>
+        ''' One count, nPeakQ, is kept for PeakStage, PeakTime and PeakQ alike, so all three arrays
+        ''' need to be sized together.
+        ''' </summary>
         Public PeakTime() As Double
+        Dim Type As Integer 'Type 1 = Inline structure, 2=Lateral structure
+        Dim Q99 As Double
+        Dim Q95 As Double
+        Dim Q50 As Double
+        Dim Q5 As Double
+        Dim Q1 As Double
+        Dim WS99 As Double
+        Dim WS95 As Double
+        Dim WS50 As Double
+        Dim WS5 As Double
+        Dim WS1 As Double
+        Dim Time99 As Double
+        Dim Time95 As Double
+        Dim Time50 As Double
+        Dim Time5 As Double
+        Dim Time1 As Double
+        Dim PeakProfileName As String
     End Structure
 
     Structure Reach
@@ -206,6 +258,66 @@ Module mStructures
         Public RiverName As String
         Public nReach As Integer
         Public Reach() As Reach
+        Dim RASID As Integer
+    End Structure
+    ''' <summary>
+    ''' Each array here has its own count field that is never updated automatically; resize an array
+    ''' and set its count in the same step.
+    ''' </summary>
+    Structure RASDataStruct
+        Dim River() As River
+        Dim nRiver As Integer
+        Dim RS() As RiverStations
+        Dim nRS As Integer
+        Dim Inline() As InlineStructures
+        Dim nInline As Integer
+        ''' <summary>
+        ''' The selected indexes default to 0, which names an element only once Inline or Lateral
+        ''' holds at least one entry.
+        ''' </summary>
+        Dim InlineSelectedIndex As Integer
+        Dim Lateral() As LateralStructures
+        Dim nLateral As Integer
+        Dim LateralSelectedIndex As Integer
+        Dim SA2D() As Connections
+        Dim nSA2D As Integer
+    End Structure
+    Structure InlineStructures
+        Dim Station As String
+        Dim River As String
+        Dim Reach As String
+        Dim DS_Station As String
+    End Structure
+    Structure LateralStructures
+        Dim Station As String
+        Dim River As String
+        Dim Reach As String
+    End Structure
+    Structure Connections
+        Dim Name As String
+        Dim UpStoArea As String
+        Dim DnStoArea As String
+        Dim Inside2DArea As Boolean 'Set to True if the BP is Inside a 2D Area..
+    End Structure
+
+    Structure RASPlans
+        Dim PlanName As String
+        Dim ShortID As String
+        Dim PlanTitle As String
+        Dim GeomFile As String
+        Dim GeomTitle As String
+        Dim FlowFile As String
+        Dim FlowTitle As String
+        Dim HydrographOutputInterval As String
+    End Structure
+
+    Structure HydrographCollection
+        Dim Hydrograph() As InflowHydrographStruct
+        Dim nHydrograph As Integer
+        ''' <summary>
+        ''' PlottingName has no count of its own and is sized independently of Hydrograph.
+        ''' </summary>
+        Dim PlottingName() As String
     End Structure
 
     ''' <summary>
@@ -222,22 +334,57 @@ Module mStructures
         Public QSorted() As Double
         Public Title As String
         Public Tag As Short
-        Public InvOut As ProbType
-        Public BOut As ProbType
-        Public LSSOut As ProbType
-        Public RSSOut As ProbType
-        Public TfOut As ProbType
-        Public InitOut As ProbType
-        Public CdOut As ProbType
-        Public ProgOut As ProbType
-        Public CpipeOut As ProbType
-        Public ElPipeOut As ProbType
-        Public InflowMultOut As ProbType
-        Public InflowDurationOut As ProbType
+        'Summary output
+        Dim InvOut As StatsOutput
+        Dim BOut As StatsOutput
+        Dim LSSOut As StatsOutput
+        Dim RSSOut As StatsOutput
+        Dim TfOut As StatsOutput
+        Dim InitOut As StatsOutput
+        Dim CdOut As StatsOutput
+        Dim ProgOut As StatsOutput
+        Dim CpipeOut As StatsOutput
+        Dim ElPipeOut As StatsOutput
+        Dim InflowMultOut As StatsOutput
+        Dim InflowDurationOut As StatsOutput
+        ' Running Stats
+        Dim RunningMean() As Double
+        Dim RunningVariance() As Double
+        Dim RunningStdDev() As Double
+        Dim RunningMedian() As Double
+        Dim RunningSkew() As Double
+        Dim RunningKurtosis() As Double
+        'Percentiles
+        Dim MeanPerc() As Double
+        Dim SDPerc() As Double
+        Dim SkewPerc() As Double
+        Dim KurtPerc() As Double
+        'River and Reach  Information
+        Dim SplitTime() As Single
+        Dim FailureMode() As Integer
 
     End Structure
     'Title = string to dimension title for array
     'Tag=1st short (|) to designate in which form data is to be entered
+
+    Structure BinStruct
+        Dim BinSize As Integer
+        Dim MinValue As Double
+        Dim MaxValue As Double
+        Dim Values() As Double
+        Dim nValues As Integer
+    End Structure
+    Structure StatsOutput
+        Dim Name As String
+        Dim Mean As Double
+        Dim StdDev As Double
+        Dim Skew As Double
+        Dim SampleSize As Integer
+        Dim Sample() As Double
+    End Structure
+    Structure ProbabilityClasses
+        Dim Value As Double
+    End Structure
 
     Structure ChartType
         Public Name As String
@@ -297,16 +444,20 @@ Module mStructures
     Public NoImpact As Double
     ''' <summary>
     ''' This is set to 32.2 alongside the default English units.
+    ''' g stays 0 until PickUnits sets it from SIUnits.
     ''' </summary>
     Public g As Single
     Public Pi As Single
 
     Public Title As String
+    Public McBreachType As String
+    Public McBreachVersion As String
     Public ProjName As String
 
     Public OpenLastFile As Boolean
     Public LimitPipingEl As Boolean
     Public ShowRAS As Boolean
+    Public ComputeSampleOnly As Boolean
     ''' <summary>
     ''' DataLine, ID and EqualLoc are scratch values for the loader. SaveMcBreachtoFile declares its
     ''' own local ID.
@@ -338,5 +489,7 @@ Module mStructures
     Public FlowPlotArea As DataVisualization.Charting.ChartArea
     Public Profile As ProfileToPlot
     Public SIUnits As Boolean  'true = SI Units, false = English Units
+
+    Public e As Single = 2.718282
 #End Region
 End Module

@@ -9,6 +9,15 @@ Module mUnits
     ''' </summary>
     Public Unit(18) As String
     ''' <summary>
+    ''' Indexes of Unit() as the unit labels use them: index 0 is never filled, so it gives the blank
+    ''' label of the side slopes, and 17 is the weir coefficient's unit.
+    ''' </summary>
+    Public Enum Ucode
+        NonDimensional = 0
+        Feet = 1
+        Dimensionless = 17
+    End Enum
+    ''' <summary>
     ''' Call this again whenever SIUnits changes, since the labels and g keep the system in force at
     ''' the last call. g is 9.81 m/s^2 in SI and 32.2 ft/s^2 otherwise.
     ''' </summary>
