@@ -702,7 +702,7 @@ Partial Public Class clsGetRAS
         End Select
     End Function
     Public Sub RunRAS(ByVal ProjectToOpen As String, ByVal PlanToRun As String)
-        Dim ErrMsg() As Array = Nothing
+        Dim ErrMsg As Array = Nothing
         Dim nErrMsg As Integer
         Dim s As String = Nothing
         ' Lets pending form messages run before the blocking controller calls below.

@@ -86,11 +86,10 @@ Partial Friend Class frmMain
 		Dim xSeries As System.Windows.Forms.DataVisualization.Charting.Series
 		
 		If (FirstTimeToPlot = False) Then
-			' Series index Realization - 2 is the previous realization's series, as one series is
-			' added per call starting at index 0. It is dimmed so only the newest hydrograph stays
-			' red.
-			xPlot.chrtPlot.Series(Realization - 2).Color = Color.LightBlue
-			xPlot.chrtPlot.Series(Realization - 2).BorderWidth = 1
+			' The last series is the previous realization's, as one series is added per call. It is
+			' dimmed so only the newest hydrograph stays red.
+			xPlot.chrtPlot.Series(xPlot.chrtPlot.Series.Count - 1).Color = Color.LightBlue
+			xPlot.chrtPlot.Series(xPlot.chrtPlot.Series.Count - 1).BorderWidth = 1
 		End If
 		
 		xSeries = New DataVisualization.Charting.Series("Realization " & Realization)

@@ -696,27 +696,46 @@ Partial Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Yes saves and then closes, and No closes without saving. Cancel, or dismissing the message
-    ''' box, leaves the form open.
+    ''' Closing the window, by this item or by its close box, asks about unsaved changes once, in
+    ''' frmMain_FormClosing.
     ''' </summary>
     Private Sub mnuQuit_Click(sender As Object, e As EventArgs) Handles mnuQuit.Click
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Yes saves and then closes, and No closes without saving. Cancel, dismissing the message
+    ''' box, or cancelling the Save As that a project without a file goes to, leaves the form open.
+    ''' </summary>
+    Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         If mStructures.McBreachSaved = False Then
             Dim YesNo As MsgBoxResult
             YesNo = MsgBox("McBreach hasn't been saved.  Would you like to save changes before exiting?", MsgBoxStyle.YesNoCancel)
             If YesNo = vbYes Then
-                ' SaveMcBreach runs before SaveMcBreachtoFile. The saved flag and status text are
-                ' set only after both calls return.
-                SaveMcBreach()
-                mProcedures.SaveMcBreachtoFile()
-                mStructures.McBreachSaved = True
-                lblStatus.Text = "Saved."
+                mnuSave_Click(mnuSave, e)
+                e.Cancel = Not mStructures.McBreachSaved
             ElseIf YesNo = vbNo Then
                 'Do nothing, just exit.
             Else
-                Exit Sub
+                e.Cancel = True
             End If
         End If
-        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A project without a file goes to Save As, which comes back here once the file is named.
+    ''' </summary>
+    Private Sub mnuSave_Click(sender As Object, e As EventArgs) Handles mnuSave.Click, btnSave.Click
+        If McBreachFile = vbNullString Then
+            mnuSaveAs_Click(sender, e)
+            Exit Sub
+        End If
+        ' SaveMcBreach runs before SaveMcBreachtoFile. The saved flag and status text are
+        ' set only after both calls return.
+        SaveMcBreach()
+        mProcedures.SaveMcBreachtoFile()
+        mStructures.McBreachSaved = True
+        lblStatus.Text = "Saved."
     End Sub
 
     ''' <summary>
@@ -734,7 +753,7 @@ Partial Class frmMain
     ''' Toggled by hand, like mnuOpenLastProject; the check mark and mStructures.ShowRAS must be
     ''' kept in step.
     ''' </summary>
-    Private Sub mnuShowHECRASWhileComputing_Click(sender As Object, e As EventArgs) Handles mnuShowHECRASWhileComputing.Click
+    Private Sub mnuShowHECRASWhileComputing_Click(sender As Object, e As EventArgs) Handles mnuShowHECRASWhileComputing.Click, btnShowRAS.Click
         If mnuShowHECRASWhileComputing.Checked Then
             mnuShowHECRASWhileComputing.Checked = False
             mStructures.ShowRAS = False
@@ -792,7 +811,7 @@ Partial Class frmMain
         frmPlot.PlotPeakFlowHistogram()
     End Sub
 
-    Private Sub InflowHydrographToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InflowHydrographToolStripMenuItem.Click
+    Private Sub InflowHydrographToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InflowHydrographToolStripMenuItem.Click, btnInflows.Click
         ' VB string equality treats Nothing and "" as equal. Both an unset and an empty project
         ' name therefore block the inflow window.
         If mStructures.McBreach.RASProjectName = vbNullString Then
@@ -812,6 +831,300 @@ Partial Class frmMain
             End If
             frmInflow.Show()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' A fresh project: no file, no HEC-RAS project, the defaults in every input and the unit
+    ''' system they bring, as at a start without a last project.
+    ''' </summary>
+    Private Sub mnuNew_Click(sender As Object, e As EventArgs) Handles mnuNew.Click, btnNew.Click
+        ClearRASProject()
+        SetVariableDefaults()
+        McBreachFile = Nothing
+        cboRasPlan.Items.Clear()
+        cboDam.Items.Clear()
+        Populatetxtboxes()
+        LoadMcBreachObjects()
+        If SIUnits Then mnuSIUnits_Click(mnuSIUnits, e) Else mnuUSUnits_Click(mnuUSUnits, e)
+        ' LoadMcBreachObjects leaves the Invert inputs shown, whichever tab is selected.
+        tabParam_SelectedIndexChanged(tabParam, e)
+    End Sub
+
+    ''' <summary>
+    ''' Loads the chosen project file as frmMain_Load loads the last one, with its HEC-RAS project,
+    ''' plans and dam. A freshly opened project counts as saved.
+    ''' </summary>
+    Private Sub mnuOpen_Click(sender As Object, e As EventArgs) Handles mnuOpen.Click, btnOpen.Click
+        Dim dlg As New OpenFileDialog With {.Filter = McBreachFileFilter, .Title = "Open McBreach Project"}
+        If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
+        McBreachFile = dlg.FileName
+        LoadMcBreachToMemory()
+        cboRasPlan.Items.Clear()
+        cboDam.Items.Clear()
+        Populatetxtboxes()
+        LoadMcBreachObjects()
+        If SIUnits Then mnuSIUnits_Click(mnuSIUnits, e) Else mnuUSUnits_Click(mnuUSUnits, e)
+        tabParam_SelectedIndexChanged(tabParam, e)
+        FillInRASInfo(New RAS507.HECRASController)
+        McBreachSaved = True
+    End Sub
+
+    Private Const McBreachFileFilter As String = "McBreach Projects (*.mcb)|*.mcb|All Files (*.*)|*.*"
+
+    ''' <summary>
+    ''' Names the project file, the project name and path that the file records, then saves.
+    ''' </summary>
+    Private Sub mnuSaveAs_Click(sender As Object, e As EventArgs) Handles mnuSaveAs.Click, btnSaveAs.Click
+        Dim SE As New clsStringEditors
+        Dim dlg As New SaveFileDialog With {.Filter = McBreachFileFilter, .DefaultExt = "mcb", .Title = "Save McBreach Project As"}
+        If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
+        McBreachFile = dlg.FileName
+        McBreach.McBreachProject = SE.GetFileNameAndExtOnly(McBreachFile)
+        McBreach.McBreachPath = SE.GetPathOnly(McBreachFile)
+        McBreach.McBreachPathProject = McBreachFile
+        lblMcBreachProject.Text = SE.TrimFileName(McBreachFile, McBreachTextBoxLength)
+        mnuSave_Click(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Links a HEC-RAS project: its current plan is selected afresh, and its plans and dams are
+    ''' listed.
+    ''' </summary>
+    Private Sub btnOpenRAS_Click(sender As Object, e As EventArgs) Handles btnOpenRAS.Click
+        Dim SE As New clsStringEditors
+        Dim dlg As New OpenFileDialog With {.Filter = "HEC-RAS Projects (*.prj)|*.prj|All Files (*.*)|*.*", .Title = "Select HEC-RAS Project"}
+        If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
+        With McBreach
+            .RASProjectNamePath = dlg.FileName
+            .RASProjectName = SE.GetFileNameAndExtOnly(dlg.FileName)
+            .RASProjectPath = SE.GetPathOnly(dlg.FileName)
+            .PlanSelectID = Nothing
+            .PlanSelect = Nothing
+        End With
+        FillInRASInfo(New RAS507.HECRASController)
+    End Sub
+
+    ''' <summary>
+    ''' The chosen dam becomes RasDamID; PopulateDamCombo then sets its type and index and selects it
+    ''' again, which returns here at once.
+    ''' </summary>
+    Private Sub cboDam_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboDam.SelectedIndexChanged
+        If cboDam.SelectedIndex < 0 OrElse cboDam.Text = McBreach.RasDamID Then Exit Sub
+        McBreach.RasDamID = cboDam.Text
+        PopulateDamCombo()
+    End Sub
+
+    Private Sub cboProbModeInv_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboProbModeInv.SelectedIndexChanged
+        SetAllTabControlsToInvisible()
+        SetInvObjects(cboProbModeInv.SelectedIndex, cboDistributionInv.SelectedIndex)
+        InputChanged()
+    End Sub
+
+    Private Sub cboProbModeB_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboProbModeB.SelectedIndexChanged
+        SetAllTabControlsToInvisible()
+        SetBObjects(cboProbModeB.SelectedIndex, cboDistributionB.SelectedIndex)
+        InputChanged()
+    End Sub
+
+    Private Sub cboProbModeInit_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboProbModeInit.SelectedIndexChanged
+        SetAllTabControlsToInvisible()
+        SetInitObjects(cboProbModeInit.SelectedIndex, cboDistributionInit.SelectedIndex)
+        InputChanged()
+    End Sub
+
+    Private Sub cboProbModeCd_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboProbModeCd.SelectedIndexChanged
+        SetAllTabControlsToInvisible()
+        SetCdObjects(cboProbModeCd.SelectedIndex, cboDistributionCd.SelectedIndex)
+        InputChanged()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the inputs of the selected tab's parameter, whether the tab is picked by hand or by
+    ''' code.
+    ''' </summary>
+    Private Sub tabParam_SelectedIndexChanged(sender As Object, e As EventArgs) Handles tabParam.SelectedIndexChanged
+        SetAllTabControlsToInvisible()
+        Select Case tabParam.SelectedIndex
+            Case 0 : SetInvObjects(cboProbModeInv.SelectedIndex, cboDistributionInv.SelectedIndex)
+            Case 1 : SetBObjects(cboProbModeB.SelectedIndex, cboDistributionB.SelectedIndex)
+            Case 2 : SetLSSObjects(cboProbModeLSS.SelectedIndex, cboDistributionLSS.SelectedIndex)
+            Case 3 : SetRSSObjects(cboProbModeRSS.SelectedIndex, cboDistributionRSS.SelectedIndex)
+            Case 4 : SetTfObjects(cboProbModeTf.SelectedIndex, cboDistributionTf.SelectedIndex)
+            Case 5 : SetInitObjects(cboProbModeInit.SelectedIndex, cboDistributionInit.SelectedIndex)
+            Case 6 : SetCdObjects(cboProbModeCd.SelectedIndex, cboDistributionCd.SelectedIndex)
+            Case 7 : SetProgObjects(cboProbModeProg.SelectedIndex, cboDistributionProg.SelectedIndex)
+            Case 8 : SetCPipeObjects(cboProbModeCPipe.SelectedIndex, cboDistributionCPipe.SelectedIndex)
+            Case 9 : SetElPipeObjects(cboProbModeElPipe.SelectedIndex, cboDistributionElPipe.SelectedIndex)
+        End Select
+    End Sub
+
+    Private Sub chkMultOfHeight_CheckedChanged(sender As Object, e As EventArgs) Handles chkMultOfHeight.CheckedChanged
+        SetAllTabControlsToInvisible()
+        SetBObjects(cboProbModeB.SelectedIndex, cboDistributionB.SelectedIndex)
+        SetUnitsInForms(SIUnits)
+        InputChanged()
+    End Sub
+
+    Private Sub chkErosionRate_CheckedChanged(sender As Object, e As EventArgs) Handles chkErosionRate.CheckedChanged
+        SetAllTabControlsToInvisible()
+        SetTfObjects(cboProbModeTf.SelectedIndex, cboDistributionTf.SelectedIndex)
+        SetUnitsInForms(SIUnits)
+        InputChanged()
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the text from when the box was entered, so Leave can put it back if the crest check
+    ''' fails.
+    ''' </summary>
+    Private Sub txtCrestEl_Enter(sender As Object, e As EventArgs) Handles txtCrestEl.Enter
+        tmpCrestEl = txtCrestEl.Text
+    End Sub
+
+    Private Sub txtCrestEl_Leave(sender As Object, e As EventArgs) Handles txtCrestEl.Leave
+        If CheckCrestElToInvertMax() = False And chkMultOfHeight.Checked Then
+            MsgBox("You have entered a crest elevation of " & txtCrestEl.Text & ", and the absolute maximum invert elevation is " & txtInvMax.Text & ". The dam crest elevation must be greater than or equal to the absolute maximum invert elevation.")
+            txtCrestEl.Text = tmpCrestEl
+        End If
+    End Sub
+
+    Private Sub txtCrestEl_TextChanged(sender As Object, e As EventArgs) Handles txtCrestEl.TextChanged
+        InputChanged()
+    End Sub
+
+    Private Sub txtPiping_TextChanged(sender As Object, e As EventArgs) Handles txtCPipeMin.TextChanged, txtCPipeMax.TextChanged, txtCPipeMean.TextChanged, txtCPipeStdDev.TextChanged, txtCPipeValue.TextChanged,
+            txtElPipeMin.TextChanged, txtElPipeMax.TextChanged, txtElPipeMean.TextChanged, txtElPipeStdDev.TextChanged, txtElPipeValue.TextChanged
+        InputChanged()
+    End Sub
+
+    Private Sub btnSelectSampleFile_Click(sender As Object, e As EventArgs) Handles btnSelectSampleFile.Click
+        Dim dlg As New OpenFileDialog With {.Filter = "McBreach Samples (*.smp)|*.smp|All Files (*.*)|*.*", .Title = "Select Sample File"}
+        If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
+        McBreach.SampleFileToRead = dlg.FileName
+        lblSampleFile.Text = New clsStringEditors().TrimFileName(McBreach.SampleFileToRead, SampleFileTextBoxLength)
+        InputChanged()
+    End Sub
+
+    Private Sub mnuPreservePeakForInflowDurationAdjustment_Click(sender As Object, e As EventArgs) Handles mnuPreservePeakForInflowDurationAdjustment.Click
+        mnuPreservePeakForInflowDurationAdjustment.Checked = Not mnuPreservePeakForInflowDurationAdjustment.Checked
+        McBreach.PreservePeakFlow = mnuPreservePeakForInflowDurationAdjustment.Checked
+        InputChanged()
+    End Sub
+
+    ''' <summary>
+    ''' The compute reads these two marks; they are not saved with the project.
+    ''' </summary>
+    Private Sub mnuShowInflowHydrographWhileComputing_Click(sender As Object, e As EventArgs) Handles mnuShowInflowHydrographWhileComputing.Click
+        mnuShowInflowHydrographWhileComputing.Checked = Not mnuShowInflowHydrographWhileComputing.Checked
+    End Sub
+
+    Private Sub mnuShowBreachHydrographWhileComputing_Click(sender As Object, e As EventArgs) Handles mnuShowBreachHydrographWhileComputing.Click
+        mnuShowBreachHydrographWhileComputing.Checked = Not mnuShowBreachHydrographWhileComputing.Checked
+    End Sub
+
+    Private Sub btnSDHelp_Click(sender As Object, e As EventArgs) Handles btnSDHelp.Click
+        frmSDHelp.Show()
+    End Sub
+
+    ''' <summary>
+    ''' The share of the sampled breach parameter sets whose erosion rate over head lies above 21 or
+    ''' below 1.6.
+    ''' </summary>
+    Private Sub ERHwToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ERHwToolStripMenuItem.Click
+        Dim PercAbove, PercBelow As Double
+        If McBreach.Out.BOut.SampleSize < 1 Then
+            MsgBox("There are no sampled breach parameters to check.  Compute first.")
+            Exit Sub
+        End If
+        Dim Outside As Boolean = CheckERHWRatio(PercAbove, PercBelow)
+        MsgBox(Math.Round(PercAbove, 1) & "% of the breach parameter sets have an ER/Hw ratio above 21 and " & Math.Round(PercBelow, 1) & "% below 1.6." &
+               If(Outside, "  More than 5% lie outside this range; review the breach parameter distributions.", ""), Title:="ER/Hw Ratio Check")
+    End Sub
+
+    Private Sub PeakFlowExceedanceToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PeakFlowExceedanceToolStripMenuItem.Click
+        Dim frmPlot As New frmPlot
+        frmPlot.PlotPeakFlowExceedance()
+    End Sub
+
+    ''' <summary>
+    ''' The ten sampled breach parameters of the last run, in the order of the tabs that name them.
+    ''' </summary>
+    Private Function SampledParameters() As StatsOutput()
+        With McBreach.Out
+            Return {.InvOut, .BOut, .LSSOut, .RSSOut, .TfOut, .InitOut, .CdOut, .ProgOut, .CpipeOut, .ElPipeOut}
+        End With
+    End Function
+
+    ''' <summary>
+    ''' One row per realization with its peak flow and sampled breach parameters to three decimals,
+    ''' largest peak first with its exceedance probability, as the exceedance plot ranks them.
+    ''' </summary>
+    Private Sub EPBreachParameterSetsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EPBreachParameterSetsToolStripMenuItem.Click
+        Dim n As Integer = McBreach.Out.nPeakQ
+        If n < 1 Then
+            MsgBox("There are no computed peak flows yet.  Compute first.")
+            Exit Sub
+        End If
+        Dim P() As StatsOutput = SampledParameters()
+        Dim Table As New DataTable
+        Table.Columns.Add("Realization", GetType(Integer))
+        Table.Columns.Add("Exceedance Probability (%)", GetType(Double))
+        Table.Columns.Add("Peak Flow (" & Unit(5) & ")", GetType(Double))
+        For k As Integer = 0 To P.Length - 1
+            Table.Columns.Add(tabParam.TabPages(k).ToolTipText, GetType(Double))
+        Next
+        Dim Order() As Integer = Enumerable.Range(1, n).OrderByDescending(Function(i) McBreach.Out.PeakQ(i)).ToArray()
+        For r As Integer = 1 To n
+            Dim Row As DataRow = Table.Rows.Add(Order(r - 1), Math.Round(100 * r / (n + 1), 2), Math.Round(McBreach.Out.PeakQ(Order(r - 1)), 3))
+            For k As Integer = 0 To P.Length - 1
+                Row(3 + k) = Math.Round(P(k).Sample(Order(r - 1)), 3)
+            Next
+        Next
+        Dim frmTable As New frmTable With {.Text = "EP Breach Parameter Sets"}
+        frmTable.grdTable.DataSource = Table
+        frmTable.Show()
+    End Sub
+
+    ''' <summary>
+    ''' For each breach parameter, the count, mean, standard deviation (n - 1), minimum and maximum
+    ''' of its sample, slot 0 left out, to three decimals.
+    ''' </summary>
+    Private Sub BreachParameterDistributionToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BreachParameterDistributionToolStripMenuItem.Click
+        If McBreach.Out.InvOut.SampleSize < 1 Then
+            MsgBox("There are no sampled breach parameters yet.  Compute first.")
+            Exit Sub
+        End If
+        Dim P() As StatsOutput = SampledParameters()
+        Dim Table As New DataTable
+        Table.Columns.Add("Breach Parameter", GetType(String))
+        For Each Name As String In {"Count", "Mean", "Standard Deviation", "Minimum", "Maximum"}
+            Table.Columns.Add(Name, GetType(Double))
+        Next
+        For k As Integer = 0 To P.Length - 1
+            Dim x() As Double = P(k).Sample.Skip(1).Take(P(k).SampleSize).ToArray()
+            Dim Mean As Double = x.Average()
+            Dim SD As Double = If(x.Length > 1, Math.Sqrt(x.Sum(Function(v) (v - Mean) ^ 2) / (x.Length - 1)), 0)
+            Table.Rows.Add(tabParam.TabPages(k).ToolTipText, x.Length, Math.Round(Mean, 3), Math.Round(SD, 3), Math.Round(x.Min(), 3), Math.Round(x.Max(), 3))
+        Next
+        Dim frmTable As New frmTable With {.Text = "Breach Parameter Distribution"}
+        frmTable.grdTable.DataSource = Table
+        frmTable.Show()
+    End Sub
+
+    Private Sub LogOutputFileToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LogOutputFileToolStripMenuItem.Click
+        If McBreachFile = vbNullString OrElse Not FileExists(McBreachFile & "Log.out") Then
+            MsgBox("There is no log output file yet.  Compute first.")
+            Exit Sub
+        End If
+        Dim frmText As New frmText
+        frmText.ShowFile(McBreachFile & "Log.out")
+    End Sub
+
+    ''' <summary>
+    ''' The user's manual is a plain text file beside the program.
+    ''' </summary>
+    Private Sub UsersManualToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UsersManualToolStripMenuItem.Click
+        Dim frmText As New frmText
+        frmText.ShowFile(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "McBreachUsersManual.txt"))
     End Sub
 
 End Class

@@ -334,13 +334,11 @@ Partial Class frmMain
         '
         Me.mnuShowInflowHydrographWhileComputing.Name = "mnuShowInflowHydrographWhileComputing"
         Me.mnuShowInflowHydrographWhileComputing.Text = "Show Inflow Hydrographs While Computing"
-        Me.mnuShowInflowHydrographWhileComputing.CheckOnClick = True
         '
         'mnuShowBreachHydrographWhileComputing
         '
         Me.mnuShowBreachHydrographWhileComputing.Name = "mnuShowBreachHydrographWhileComputing"
         Me.mnuShowBreachHydrographWhileComputing.Text = "Show Breach Hydrographs While Computing"
-        Me.mnuShowBreachHydrographWhileComputing.CheckOnClick = True
         '
         'mnuLimitPipingEl
         '
@@ -351,7 +349,6 @@ Partial Class frmMain
         '
         Me.mnuPreservePeakForInflowDurationAdjustment.Name = "mnuPreservePeakForInflowDurationAdjustment"
         Me.mnuPreservePeakForInflowDurationAdjustment.Text = "Preserve Peak for Inflow Duration Adjustment"
-        Me.mnuPreservePeakForInflowDurationAdjustment.CheckOnClick = True
         '
         'ToolStripMenuItem3
         '

@@ -347,9 +347,10 @@ Partial Class frmMain
           ReDim Preserve .PeakQ(n), .InvOut.Sample(n), .BOut.Sample(n), .LSSOut.Sample(n), .RSSOut.Sample(n), .TfOut.Sample(n), .InitOut.Sample(n),
             .CdOut.Sample(n), .ProgOut.Sample(n), .CpipeOut.Sample(n), .ElPipeOut.Sample(n), .InflowMultOut.Sample(n), .InflowDurationOut.Sample(n)
         ElseIf InBlock And InStr(st, " = ") > 0 Then
-          ' The sample is the first number after " = ", or the last one where the line also gives
-          ' the multiplier, the erosion rate or the sampled progression.
-          First = SE.DoubleVal(Split(Mid(st, InStr(st, " = ") + 3), " ")(0))
+          ' The sample is the first number after " = " (less the period that ends a computed
+          ' piping elevation), or the last one where the line also gives the multiplier, the
+          ' erosion rate or the sampled progression.
+          First = SE.DoubleVal(Split(Mid(st, InStr(st, " = ") + 3), " ")(0).TrimEnd("."c))
           Last = SE.DoubleVal(Mid(st, InStrRev(st, " = ") + 3))
           Select Case Microsoft.VisualBasic.Left(st, InStr(st, " = ") - 1)
             Case "Peak Q" : .PeakQ(n) = First

@@ -30,13 +30,11 @@ Module mFunctions
         If x = 3.402823E+38F Then IsAnyUndefinedSingle = True
     End Function
     ''' <summary>
-    ''' Randomize with no argument reseeds from the system timer on every call before Rnd draws a
-    ''' value in [0, 1).
+    ''' One generator, seeded from the clock once, draws every value in [0, 1).
     ''' </summary>
     Public Function GetRandomNumber() As Double
-        Dim MyRnd As New Random
-        Randomize()
-        GetRandomNumber = Rnd()
+        Static MyRnd As New Random
+        GetRandomNumber = MyRnd.NextDouble()
     End Function
 
     ''' <summary>

@@ -1074,7 +1074,7 @@ Module mProcedures
     ''' from dl(1) to dl(12). BailOut and SampleSizeDifferent are only ever set to True here, so the
     ''' caller must clear them first.
     ''' </summary>
-    Public Sub ReadFromSampleFile(ByVal SampleFileToRead As String, ByVal NumRealizations As Integer, ByRef BailOut As Boolean, ByRef SampleSizeDifferent As Boolean, ByRef Message As String)
+    Public Sub ReadFromSampleFile(ByVal SampleFileToRead As String, ByRef NumRealizations As Integer, ByRef BailOut As Boolean, ByRef SampleSizeDifferent As Boolean, ByRef Message As String)
         Dim SR1 As System.IO.StreamReader
         Dim SampleLine As String
         Dim dl() As String = Nothing
@@ -1147,8 +1147,7 @@ Module mProcedures
                 .InflowMultOut.SampleSize = i
                 .InflowDurationOut.SampleSize = i
 
-                ' NumRealizations is ByVal. The new count reaches the caller only through the
-                ' SampleSize fields, SampleSizeDifferent and Message.
+                ' NumRealizations is ByRef, so the caller's sample size takes the file's count.
                 If NumRealizations <> i Then
                     NumRealizations = i
                     SampleSizeDifferent = True

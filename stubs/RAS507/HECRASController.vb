@@ -2,9 +2,11 @@
 ' not a hydraulic model. It reads the project, plan, geometry and unsteady flow files that McBreach
 ' reads and writes, and Compute_CurrentPlan writes a plain outflow series for each Breach Loc of the
 ' current plan to the plan's HDF results file: the first inflow hydrograph of the unsteady flow file
-' plus a weir flow Cd * b * h^1.5, b growing to the breach bottom width over the formation time
-' along the breach progression curve, h the trigger water surface less the breach bottom. The pool
-' is taken to stand at the trigger water surface from the start. It starts no process.
+' plus a weir flow Cd * b * h^1.5, b growing to the breach's mean width (bottom width and side
+' slopes) over the formation time along the breach progression curve, h the trigger water surface
+' less the breach bottom; in piping mode an orifice flow Cpipe * b * h * (2 g hp)^0.5 instead, hp
+' the trigger water surface less the piping elevation. The pool is taken to stand at the trigger
+' water surface from the start. It starts no process.
 Imports System.IO
 Imports HDFPInvokeDotNet
 
@@ -15,11 +17,13 @@ Namespace RAS507
         Private PlanFiles As New List(Of String) 'plan file extensions ("p01") in project order
         Private CurrentPlan As String
         Private ComputationWindowShown As Boolean
+        Private Gravity As Double
 
         ''' <summary>
         ''' One Breach Loc of the plan: its fields, the Breach Geom fields (2 bottom width, 3 bottom
-        ''' elevation, 9 formation time in hours, 10 weir coefficient), the trigger water surface (field 2 of
-        ''' Breach Start) and the progression curve as time fraction, width fraction pairs.
+        ''' elevation, 4 and 5 side slopes, 6 piping, 7 piping coefficient, 8 piping elevation, 9 formation
+        ''' time in hours, 10 weir coefficient), the trigger water surface (field 2 of Breach Start) and
+        ''' the progression curve as time fraction, width fraction pairs.
         ''' </summary>
         Private Class Breach
             Public Loc(), Geom() As String
@@ -30,7 +34,9 @@ Namespace RAS507
         Public Sub Project_Open(ByVal ProjectFileName As String)
             Project_Close()
             ProjectFile = ProjectFileName
+            Gravity = 32.174
             For Each s As String In File.ReadAllLines(ProjectFileName)
+                If Trim(s) = "SI Units" Then Gravity = 9.81
                 If KeyOf(s) = "Plan File" Then PlanFiles.Add(ValueOf(s))
                 If KeyOf(s) = "Current Plan" Then CurrentPlan = ValueOf(s)
             Next
@@ -136,15 +142,17 @@ Namespace RAS507
                     progTime(j) = b.Progression(2 * j)
                     progWidth(j) = b.Progression(2 * j + 1)
                 Next
-                Dim width As Double = Val(Field(b.Geom, 1))
                 Dim head As Double = Math.Max(0, b.Trigger - Val(Field(b.Geom, 2)))
+                Dim width As Double = Val(Field(b.Geom, 1)) + (Val(Field(b.Geom, 3)) + Val(Field(b.Geom, 4))) / 2 * head
                 Dim formation As Double = Val(Field(b.Geom, 8)) * 3600
                 Dim cd As Double = Val(Field(b.Geom, 9))
+                Dim full As Double = cd * width * head ^ 1.5
+                If Field(b.Geom, 5) = "True" Then full = Val(Field(b.Geom, 6)) * width * head * Math.Sqrt(2 * Gravity * Math.Max(0, b.Trigger - Val(Field(b.Geom, 7))))
                 Dim q(rows - 1, 0) As Single
                 For r As Integer = 0 To rows - 1
                     Dim fraction As Double = 1
                     If formation > 0 Then fraction = Interpolate(progTime, progWidth, r * dtOut / formation)
-                    q(r, 0) = CSng(Interpolate(flowTimes, inflow, r * dtOut) + cd * width * fraction * head ^ 1.5)
+                    q(r, 0) = CSng(Interpolate(flowTimes, inflow, r * dtOut) + full * fraction)
                 Next
                 series(name) = q
             Next
