@@ -59,7 +59,7 @@ Namespace RAS507
 
         Public Sub Plan_SetCurrent(ByVal PlanTitleToSet As String)
             For Each p As String In PlanFiles
-                If ReadValue(FileOf(p), "Plan Title") = Trim(PlanTitleToSet) Then CurrentPlan = p
+                If ReadValue(File.ReadAllLines(FileOf(p)), "Plan Title") = Trim(PlanTitleToSet) Then CurrentPlan = p
             Next
         End Sub
 
@@ -80,7 +80,7 @@ Namespace RAS507
         ''' </summary>
         Public Sub Output_GetRivers(ByRef nRiver As Integer, ByRef RiverName As Array)
             Dim rivers As New List(Of String)
-            For Each s As String In File.ReadAllLines(FileOf(ReadValue(FileOf(CurrentPlan), "Geom File")))
+            For Each s As String In File.ReadAllLines(FileOf(ReadValue(File.ReadAllLines(FileOf(CurrentPlan)), "Geom File")))
                 If KeyOf(s) = "River Reach" AndAlso Not rivers.Contains(Field(ValueOf(s), 0)) Then rivers.Add(Field(ValueOf(s), 0))
             Next
             nRiver = rivers.Count
@@ -95,9 +95,9 @@ Namespace RAS507
         Public Sub Compute_CurrentPlan(ByRef nmsg As Integer, ByRef Msg As Array, Optional ByVal BlockingMode As Boolean = True)
             Dim messages As New List(Of String)
             Dim plan() As String = File.ReadAllLines(FileOf(CurrentPlan))
-            Dim geom() As String = File.ReadAllLines(FileOf(ReadValue(FileOf(CurrentPlan), "Geom File")))
-            Dim flow() As String = File.ReadAllLines(FileOf(ReadValue(FileOf(CurrentPlan), "Flow File")))
-            Dim dtOut As Double = Seconds(ReadValue(FileOf(CurrentPlan), "Output Interval"))
+            Dim geom() As String = File.ReadAllLines(FileOf(ReadValue(plan, "Geom File")))
+            Dim flow() As String = File.ReadAllLines(FileOf(ReadValue(plan, "Flow File")))
+            Dim dtOut As Double = Seconds(ReadValue(plan, "Output Interval"))
 
             'the first flow hydrograph, at the interval given before it
             Dim dtFlow As Double
@@ -218,8 +218,8 @@ Namespace RAS507
             Return Path.ChangeExtension(ProjectFile, Extension)
         End Function
 
-        Private Shared Function ReadValue(ByVal FileName As String, ByVal Key As String) As String
-            For Each s As String In File.ReadAllLines(FileName)
+        Private Shared Function ReadValue(ByVal lines() As String, ByVal Key As String) As String
+            For Each s As String In lines
                 If KeyOf(s) = Key Then Return ValueOf(s)
             Next
             Return Nothing
