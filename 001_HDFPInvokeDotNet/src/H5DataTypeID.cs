@@ -206,8 +206,6 @@ namespace HDFPInvokeDotNet
                 {
                     string name = Marshal.PtrToStringAnsi(H5T.get_member_name(TypeId, (uint)n));
                     // The stored offset is kept, so any padding in the file's layout stays.
-                    // Whether the record size is correct still depends on the sum of the field
-                    // sizes.
                     int offset = (int)H5T.get_member_offset(TypeId, (uint)n);
                     long mtype = H5T.get_member_type(TypeId, (uint)n);
                     int size = (int)H5T.get_size(mtype);

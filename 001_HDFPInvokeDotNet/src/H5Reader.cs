@@ -192,7 +192,7 @@ namespace HDFPInvokeDotNet
 
 		public void CopyAttributesTo(H5Writer writer, string SourceObject, string DestinationObject)
 		{
-			var attrs = GetAttributeNamesAndTypes(Root);
+			var attrs = GetAttributeNamesAndTypes(SourceObject);
 			foreach (var attr in attrs)
 			{
 				var attrName = attr.Item1;
@@ -214,23 +214,23 @@ namespace HDFPInvokeDotNet
 
 				if(type == typeof(String))
 				{
-					Transfer<String>(this, writer, attrName, nDims);
+					Transfer<String>(this, writer, SourceObject, DestinationObject, attrName, nDims);
 				}
 				else if(type == typeof(Int32))
 				{
-					Transfer<Int32>(this, writer, attrName, nDims);
+					Transfer<Int32>(this, writer, SourceObject, DestinationObject, attrName, nDims);
 				}
 				else if(type == typeof(Int64))
 				{
-					Transfer<Int64>(this, writer, attrName, nDims);
+					Transfer<Int64>(this, writer, SourceObject, DestinationObject, attrName, nDims);
 				}
 				else if(type == typeof(float))
 				{
-					Transfer<float>(this, writer, attrName, nDims);
+					Transfer<float>(this, writer, SourceObject, DestinationObject, attrName, nDims);
 				}
 				else if(type == typeof(double))
 				{
-					Transfer<double>(this, writer, attrName, nDims);
+					Transfer<double>(this, writer, SourceObject, DestinationObject, attrName, nDims);
 				}
 				else
 				{
@@ -244,31 +244,31 @@ namespace HDFPInvokeDotNet
 		/// <summary>
 		/// nDims selects the shape: 0 for a scalar and 1 to 3 for arrays. Any other rank throws.
 		/// </summary>
-		private static void Transfer<T>(H5Reader h5r, H5Writer h5w, string name, int nDims)
+		private static void Transfer<T>(H5Reader h5r, H5Writer h5w, string source, string destination, string name, int nDims)
 		{
 			if(nDims == 0)
 			{
 				T value = default(T);
-				h5r.ReadAttributeScalar<T>(Root, name, ref value);
-				h5w.WriteAttribute<T>(Root, name, value);
+				h5r.ReadAttributeScalar<T>(source, name, ref value);
+				h5w.WriteAttribute<T>(destination, name, value);
 			}
 			else if(nDims == 1)
 			{
 				T[] values = null;
-				h5r.ReadAttribute<T>(Root, name, ref values);
-				h5w.WriteAttribute<T>(Root, name, values);
+				h5r.ReadAttribute<T>(source, name, ref values);
+				h5w.WriteAttribute<T>(destination, name, values);
 			}
 			else if(nDims == 2)
 			{
 				T[,] values = null;
-				h5r.ReadAttribute<T>(Root, name, ref values);
-				h5w.WriteAttribute<T>(Root, name, values);
+				h5r.ReadAttribute<T>(source, name, ref values);
+				h5w.WriteAttribute<T>(destination, name, values);
 			}
 			else if(nDims == 3)
 			{
 				T[,,] values = null;
-				h5r.ReadAttribute<T>(Root, name, ref values);
-				h5w.WriteAttribute<T>(Root, name, values);
+				h5r.ReadAttribute<T>(source, name, ref values);
+				h5w.WriteAttribute<T>(destination, name, values);
 			}
 			else
 			{
@@ -477,12 +477,9 @@ namespace HDFPInvokeDotNet
 
 			int ndims = H5S.get_simple_extent_ndims(spaceId);
 			UInt64[] chunk = new UInt64[ndims];
-			// If the chunk query throws, the caller gets an empty array.
-			try
-			{
-				H5P.get_chunk(plistId, ndims, chunk);
-			}
-			catch
+			// If the chunk query fails (a negative return, as for a contiguous dataset), the
+			// caller gets an empty array.
+			if (H5P.get_chunk(plistId, ndims, chunk) < 0)
 			{
 				chunk = new UInt64[0];
 			}
@@ -1893,7 +1890,7 @@ namespace HDFPInvokeDotNet
 					new Dictionary<CompoundFieldDefinition, Array>();
 
 			CompoundTypeDefinition def = datatype.GetCompoundDataType();
-			int structSize = def.SumSize();
+			int structSize = datatype.GetSize();
 
 			// The buffer must hold whole records; with a 12-byte record, 48 bytes give 4 records
 			// and 50 bytes throw before any field is decoded.
@@ -2392,6 +2389,7 @@ namespace HDFPInvokeDotNet
 				using (var h5r2 = new H5Reader(f2))
 				{
 					RecursiveCheckFolder(Root, h5r1, h5r2);
+					CheckSubDsets(Root, h5r1, h5r2);
 				}
 			}
 		}
@@ -2406,7 +2404,7 @@ namespace HDFPInvokeDotNet
 
 				RecursiveCheckFolder(group, h5r1, h5r2);
 
-				// Datasets are compared only for subgroups, after each subgroup's own descendants.
+				// A subgroup's datasets are compared after its own descendants; the root's come last.
 				CheckSubDsets(group, h5r1, h5r2);
 			}
 		}
@@ -2455,8 +2453,7 @@ namespace HDFPInvokeDotNet
 					{
 						for(int j = 0; j <= v1.GetLength(1)-1; ++j)
 						{
-							// Unlike the 1-D float case, a NaN here counts as a mismatch.
-							if(v1[i,j] != v2[i,j])
+							if(v1[i,j] != v2[i,j] && !(float.IsNaN(v1[i,j]) && float.IsNaN(v2[i,j])))
 							{
 								throw new Exception("err");
 							}
@@ -2473,7 +2470,7 @@ namespace HDFPInvokeDotNet
 
 					for(int i = 0; i <= v1.GetLength(0)-1; ++i)
 					{
-						if(v1[i] != v2[i])
+						if(v1[i] != v2[i] && !(double.IsNaN(v1[i]) && double.IsNaN(v2[i])))
 						{
 							throw new Exception("err");
 						}
@@ -2491,7 +2488,7 @@ namespace HDFPInvokeDotNet
 					{
 						for(int j = 0; j <= v1.GetLength(1)-1; ++j)
 						{
-							if(v1[i,j] != v2[i,j])
+							if(v1[i,j] != v2[i,j] && !(double.IsNaN(v1[i,j]) && double.IsNaN(v2[i,j])))
 							{
 								throw new Exception("err");
 							}

@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Linq;
+using HDF.PInvoke;
 using HDFPInvokeDotNet;
 using Xunit;
 
@@ -367,12 +368,44 @@ namespace HDFPInvokeDotNet.Tests
         }
 
         [Fact]
+        public void ContiguousCompoundWithPaddingWrittenByTheCLibraryReads()
+        {
+            long file = H5F.create(F("padded"), H5F.ACC_TRUNC), type = H5T.create(H5T.class_t.COMPOUND, (IntPtr)24), str = H5T.copy(H5T.C_S1);
+            H5T.set_size(str, (IntPtr)6);
+            H5T.insert(type, "id", (IntPtr)0, H5T.NATIVE_INT);
+            H5T.insert(type, "v", (IntPtr)8, H5T.IEEE_F64LE);
+            H5T.insert(type, "name", (IntPtr)16, str);
+            long space = H5S.create_simple(1, new ulong[] { 3 }, null), dset = H5D.create(file, "/t", type, space);
+            var bytes = new byte[72];
+            for (int i = 0; i < 3; i++)
+            {
+                BitConverter.GetBytes(i + 1).CopyTo(bytes, 24 * i);
+                BitConverter.GetBytes(i + 1.5).CopyTo(bytes, 24 * i + 8);
+                System.Text.Encoding.ASCII.GetBytes(new string((char)('a' + i), i + 1)).CopyTo(bytes, 24 * i + 16);
+            }
+            var pin = System.Runtime.InteropServices.GCHandle.Alloc(bytes, System.Runtime.InteropServices.GCHandleType.Pinned);
+            H5D.write(dset, type, H5S.ALL, H5S.ALL, H5P.DEFAULT, pin.AddrOfPinnedObject());
+            pin.Free();
+            H5D.close(dset); H5S.close(space); H5T.close(str); H5T.close(type); H5F.close(file);
+            using (var r = new H5Reader(F("padded")))
+            {
+                var byName = r.ReadCompoundElements("/t").ToDictionary(kv => kv.Key.Name, kv => kv.Value);
+                Assert.Equal(new[] { 1, 2, 3 }, byName["id"]);
+                Assert.Equal(new[] { 1.5, 2.5, 3.5 }, byName["v"]);
+                Assert.Equal(new[] { "a", "bb", "ccc" }, byName["name"]);
+                Assert.Empty(r.GetChunkSize("/t"));
+            }
+        }
+
+        [Fact]
         public void L12_CopiesSqueezesAndCompares()
         {
             var cube = new float[,,] { { { 1, 2 } } };
             var src = Write(w =>
             {
                 w.WriteArray("/g/d", new[] { 1f, float.NaN });
+                w.WriteAttribute("/g/d", "unit", "cfs");
+                w.WriteArray("/r", new[,] { { 1.0, double.NaN } });
                 w.WriteArray("/g/h/m", Grid(2, 2));
                 w.WriteAttribute("/", "a", 5);
                 w.WriteAttribute("/", "b", new[] { 1.0, 2.0 });
@@ -398,6 +431,17 @@ namespace HDFPInvokeDotNet.Tests
                 w.WriteArray("/g/h/m", new[,] { { 0, 1 }, { 10, 12 } });
             }, "changed");
             Assert.ThrowsAny<Exception>(() => H5Reader.TestDifferences(src, F("changed")));
+            Write(w =>
+            {
+                using (var r = new H5Reader(src)) { r.CopyTo(w, "/g", "/g"); w.CreateGroup("/t"); r.CopyAttributesTo(w, "/g/d", "/t"); }
+                w.WriteArray("/r", new[,] { { 2.0, double.NaN } });
+            }, "rootChanged");
+            using (var r = new H5Reader(F("rootChanged")))
+            {
+                Assert.Equal("cfs", r.ReadAllAttributes("/t")["unit"]);
+                Assert.Empty(r.ReadAllAttributes("/"));
+            }
+            Assert.ThrowsAny<Exception>(() => H5Reader.TestDifferences(src, F("rootChanged")));
         }
         static string Fails(Action action) { return Assert.ThrowsAny<Exception>(action).Message; }
 
