@@ -22,8 +22,7 @@ Partial Friend Class frmMain
         txtSampleSize.Text = CStr(mStructures.McBreach.SampleSize)
         txtCrestEl.Text = CStr(mStructures.McBreach.DamCrestEl)
 
-        ' SampleFileTextBoxLength is the length limit passed to TrimFileName, and it stays 0 until
-        ' something sets it.
+        ' SampleFileTextBoxLength is the length limit passed to TrimFileName, set from the box's width on load.
         lblSampleFile.Text = SE.TrimFileName(mStructures.McBreach.SampleFileToRead, SampleFileTextBoxLength)
 
         '----------------------------------- inflow parameters

@@ -38,6 +38,10 @@ Partial Class frmMain
   ''' </summary>
   Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
     ProjName = "McBreach"
+    ' Each path box holds as many characters as its width takes in its own font's average letter.
+    McBreachTextBoxLength = BoxCharacters(lblMcBreachProject)
+    RASProjectTextBoxLength = BoxCharacters(lblRasProject)
+    SampleFileTextBoxLength = BoxCharacters(lblSampleFile)
     SetVariableDefaults()
     GetLastFileSetting()
     If FileExists(McBreachFile) Then LoadMcBreachToMemory() Else McBreachFile = Nothing
@@ -48,6 +52,11 @@ Partial Class frmMain
       McBreachSaved = True
     End If
   End Sub
+
+  Private Shared Function BoxCharacters(ByVal box As Label) As Long
+    Const Letters = "abcdefghijklmnopqrstuvwxyzABCDEFGHIJKLMNOPQRSTUVWXYZ"
+    Return box.ClientSize.Width * Letters.Length \ TextRenderer.MeasureText(Letters, box.Font, Size.Empty, TextFormatFlags.NoPadding).Width
+  End Function
 
   ''' <summary>
   ''' An index out of range is swallowed and leaves the earlier selection, as in frmInflows.
@@ -120,6 +129,8 @@ Partial Class frmMain
       For i = 0 To .nSA2D - 1
         cboDam.Items.Add(.SA2D(i).Name)
       Next
+      ' With no dam chosen yet the list stays unselected.
+      If McBreach.RasDamID Is Nothing Then Exit Sub
       i = cboDam.Items.IndexOf(McBreach.RasDamID)
       If i < .nInline Then
         McBreach.RasDamType = "IS"

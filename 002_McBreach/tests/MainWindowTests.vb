@@ -94,8 +94,8 @@ Public Class MainWindowTests
             Assert.Equal("7|1|2|975|990|982|True|1000|SI Units|.p01, Breach Plan|Dam Creek, Main, 500|LS|True",
                 String.Join("|", .txtSampleSize.Text, .cboProbModeInv.SelectedIndex, .cboDistributionInv.SelectedIndex, .txtInvMin.Text, .txtInvMax.Text,
                     .txtInvMean.Text, .chkMultOfHeight.Checked, .txtCrestEl.Text, .lblUnitSystem.Text, .cboRasPlan.Text, .cboDam.Text, McBreach.RasDamType, McBreachSaved))
-            Assert.EndsWith("DamTest.prj", .lblRasProject.Text)
-            Assert.EndsWith("Saved.mcb", .lblMcBreachProject.Text)
+            Assert.Equal(Project(), .lblRasProject.Text)
+            Assert.Equal(Path.Combine(dir, "Saved.mcb"), .lblMcBreachProject.Text)
         End With
     End Sub
 
@@ -137,9 +137,12 @@ Public Class MainWindowTests
     <Fact>
     Public Sub LinkingTheHecRasProjectListsItsPlanAndDamsAndEachDamSetsItsType()
         Click(main.btnOpenRAS, Project())
-        Assert.EndsWith("DamTest.prj", main.lblRasProject.Text)
+        Assert.Equal(Project(), main.lblRasProject.Text)
         Assert.Equal({".p01, Breach Plan"}, main.cboRasPlan.Items.Cast(Of String))
         Assert.Equal(0, main.cboRasPlan.SelectedIndex)
+        ' A plan picked before any dam lists the dams and selects none.
+        main.cboRasPlan.SelectedIndex = -1 : main.cboRasPlan.SelectedIndex = 0
+        Assert.Equal(-1, main.cboDam.SelectedIndex)
         Assert.Equal({"Dam Creek, Main, 900", "Dam Creek, Main, 500", "Levee Breach"}, main.cboDam.Items.Cast(Of String))
         Dim seen As New List(Of String)
         For Each i In {1, 2, 0}
@@ -259,12 +262,13 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub SampleFileIsChosenWhenTheSampleIsRead()
-        Dim file = Path.Combine(dir, "Chosen.smp")
+        ' A path longer than the box is cut to the file name.
+        Dim file = Path.Combine(Directory.CreateDirectory(Path.Combine(dir, New String("x"c, 80))).FullName, "Chosen.smp")
         IO.File.WriteAllText(file, "")
         main.cboSampleMethod.SelectedIndex = 1
         Click(main.btnSelectSampleFile, file)
         Assert.Equal(file, McBreach.SampleFileToRead)
-        Assert.EndsWith("Chosen.smp", main.lblSampleFile.Text)
+        Assert.Equal(file.Substring(0, 3) & "...\Chosen.smp", main.lblSampleFile.Text)
         Assert.False(main.tabParam.Enabled)
     End Sub
 
