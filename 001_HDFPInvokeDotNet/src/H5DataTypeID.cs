@@ -22,6 +22,7 @@ namespace HDFPInvokeDotNet
             _typeDictionary = new Dictionary<Type, long>();
             _typeDictionary.Add(typeof(float), H5T.copy(H5T.IEEE_F32LE));
             _typeDictionary.Add(typeof(double), H5T.copy(H5T.IEEE_F64LE));
+            _typeDictionary.Add(typeof(short), H5T.copy(H5T.NATIVE_SHORT));
             _typeDictionary.Add(typeof(int), H5T.copy(H5T.NATIVE_INT));
             _typeDictionary.Add(typeof(long), H5T.copy(H5T.NATIVE_LLONG));
             _typeDictionary.Add(typeof(byte), H5T.copy(H5T.NATIVE_B8));
@@ -54,10 +55,12 @@ namespace HDFPInvokeDotNet
                         H5T.set_strpad(st, H5T.str_t.NULLTERM);
                         if ((H5T.equal(st, H5T.C_S1) > 0))
                         {
+                            H5T.close(st);
                             return true;
                         }
                         else
                         {
+                            H5T.close(st);
                             return false;
                         }
 
@@ -138,7 +141,7 @@ namespace HDFPInvokeDotNet
             foreach(var f in compoundType.Fields)
             {
                 // Throws KeyNotFoundException if the field type is not in the table, for example
-                // short.
+                // uint.
                 long atype = H5T.copy(_typeDictionary[f.Type]);
                 if (f.Type == typeof(string))
                 {
@@ -204,7 +207,9 @@ namespace HDFPInvokeDotNet
                 CompoundType = new CompoundTypeDefinition();
                 for (int n = 0; n < nfields; n++)
                 {
-                    string name = Marshal.PtrToStringAnsi(H5T.get_member_name(TypeId, (uint)n));
+                    IntPtr namePtr = H5T.get_member_name(TypeId, (uint)n);
+                    string name = Marshal.PtrToStringAnsi(namePtr);
+                    H5.free_memory(namePtr);
                     // The stored offset is kept, so any padding in the file's layout stays.
                     int offset = (int)H5T.get_member_offset(TypeId, (uint)n);
                     long mtype = H5T.get_member_type(TypeId, (uint)n);

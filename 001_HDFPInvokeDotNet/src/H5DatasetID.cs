@@ -119,11 +119,11 @@ namespace HDFPInvokeDotNet
         }
 
         /// <summary>
-        /// This overload disposes nothing, so the handles it creates stay open.
+        /// This overload closes the handles it creates.
         /// </summary>
         public static void CreateExtendible(H5Reader reader, string datasetName, Type type, ulong[] chunking, int setSize = 0)
         {
-            CreateExtendible(reader.H5FileID, datasetName, type, chunking, setSize);
+            CreateExtendible(reader.H5FileID, datasetName, type, chunking, setSize).Dispose();
         }
 
         /// <summary>
@@ -156,12 +156,11 @@ namespace HDFPInvokeDotNet
         }
 
         /// <summary>
-        /// Like CreateExtendible(reader, ...), this overload drops the returned handles without
-        /// closing them.
+        /// Like CreateExtendible(reader, ...), this overload closes the handles it creates.
         /// </summary>
         public static void CreateCompound(H5Reader reader, string datasetName, CompoundTypeDefinition compoundType, ulong[] chunking)
         {
-            CreateCompound(reader.H5FileID, datasetName, compoundType, chunking);
+            CreateCompound(reader.H5FileID, datasetName, compoundType, chunking).Dispose();
         }
 
 

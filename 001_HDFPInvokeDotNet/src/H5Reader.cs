@@ -349,6 +349,7 @@ namespace HDFPInvokeDotNet
 
 			if (H5A.exists(objectID, attributeName) <= 0)
 			{
+				H5O.close(objectID);
 				throw new Exception("Attribute " + attributeName + " DNE.");
 			}
 
@@ -2010,8 +2011,8 @@ namespace HDFPInvokeDotNet
 
 		/// <summary>
 		/// The buffer is pinned only while the native call runs, and the pointer must not be kept
-		/// after the action returns. Only byte, float, double, int and Int64 arrays are handled;
-		/// every other element type, including short and string, throws NotSupportedException.
+		/// after the action returns. Only byte, short, float, double, int and Int64 arrays are
+		/// handled; every other element type, including string, throws NotSupportedException.
 		/// Callers therefore read strings into byte buffers first.
 		/// </summary>
 		protected unsafe void H5ReadWriteInternal<T>(T[] buffer, Action<IntPtr> H5ReadWriteAction)
@@ -2019,6 +2020,14 @@ namespace HDFPInvokeDotNet
 			if (typeof(T) == typeof(byte))
 			{
 				fixed (byte* ptrToAttrVals = (byte[])(object)buffer)
+				{
+					H5ReadWriteAction((IntPtr)ptrToAttrVals);
+				}
+				return;
+			}
+			if (typeof(T) == typeof(short))
+			{
+				fixed (short* ptrToAttrVals = (short[])(object)buffer)
 				{
 					H5ReadWriteAction((IntPtr)ptrToAttrVals);
 				}

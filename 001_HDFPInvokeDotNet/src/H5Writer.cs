@@ -242,9 +242,9 @@ namespace HDFPInvokeDotNet
             }
             catch (Exception ex)
             {
-                // Errors are only printed to the console and swallowed, so callers get no
-                // exception from a failed scalar write.
+                // Errors are printed to the console and passed on to the caller.
                 Console.WriteLine("WRITE ATTR ERROR: " + ex.Message);
+                throw;
             }
         }
 
@@ -289,6 +289,7 @@ namespace HDFPInvokeDotNet
             catch(Exception ex)
             {
                 Console.WriteLine("WRITE ATTR ERROR: " + ex.Message);
+                throw;
             }
         }
 
@@ -301,8 +302,8 @@ namespace HDFPInvokeDotNet
         /// <param name="values">values to write</param>
         public void WriteAttribute<T>(string objectName, string attributeName, T[,] values)
         {
-            // Unlike the 1-D overload, this one has no try/catch, so failures propagate to the
-            // caller.
+            // Unlike the 1-D overload, this one has no try/catch; failures propagate to the
+            // caller in both.
             ThrowIfNull(values, objectName, attributeName);
             WriteAttributePreCheck(objectName, attributeName);
             using (H5ObjectID objHdl = new H5ObjectID(FileId, objectName))
@@ -1356,11 +1357,10 @@ namespace HDFPInvokeDotNet
             {
                 for (int j = 0; j < values.GetLength(1); j++)
                 {
-                    // Unlike the 1-D overload this does not cut strings longer than setSize, so
-                    // such a value overruns into the next cell or throws at the row end.
+                    // Like the 1-D overload, strings longer than setSize are cut to setSize bytes.
                     byte[] row = ascii.GetBytes(values[i, j]);
                     int k;
-                    for (k = 0; k <= row.GetLength(0) - 1; k++)
+                    for (k = 0; k <= row.GetLength(0) - 1 && k < setSize; k++)
                         bytes[i, j * setSize + k] = row[k];
                     // Zero padding is written explicitly; a new array is already zeroed, so this
                     // only matters if the buffer were reused.

@@ -103,6 +103,7 @@ namespace HDFPInvokeDotNet.Tests
                 w.WriteAttribute("/g", "ss", new[] { "a", "bcd" });
                 w.WriteAttribute("/g", "m", new[,] { { 1, 2 }, { 3, 4 } });
                 w.WriteAttribute("/g", "c", cube);
+                w.WriteAttribute("/", "h", (short)-7);
             });
             using (var r = new H5Reader(f))
             {
@@ -133,6 +134,7 @@ namespace HDFPInvokeDotNet.Tests
                 Assert.Equal(d, all["d"]);
                 Assert.Equal(m, all["m"]);
                 Assert.Equal(cube, all["c"]);
+                Assert.Equal((short)-7, r.ReadAllAttributes("/")["h"]);
 
                 Assert.Equal(new[] { "c", "d", "i", "m", "s", "ss" }, r.GetAttributeNames("/g").OrderBy(n => n));
                 Assert.Equal(typeof(int), r.GetAttributeType("/g", "i"));
@@ -318,6 +320,7 @@ namespace HDFPInvokeDotNet.Tests
                 w.AddStringElements("/s1", new[] { "d", "e" }, 1);
                 w.Create2dExtendibleStringDataset("/s2", 1, 2, 3);
                 w.AddStringRows("/s2", new[,] { { "a", "bcd" } });
+                w.AddStringRows("/s2", new[,] { { "e", "toolong" } });
             });
             using (var r = new H5Reader(f))
             {
@@ -329,7 +332,7 @@ namespace HDFPInvokeDotNet.Tests
                 Assert.Equal(new[] { 1.0, 2, 3, 4, 0.5, double.NaN, double.NaN, 9 }, e1);
                 Assert.Equal(new[,] { { -1, 2, 5, 0 }, { 3, 4, 6, 0 }, { 0, 0, 7, 8 }, { 0, 0, 9, 10 }, { 0, 0, 0, 11 } }, e2);
                 Assert.Equal(new[] { "abc", "toolo", "d" }, s1);
-                Assert.Equal(new[,] { { "a", "bcd" } }, s2);
+                Assert.Equal(new[,] { { "a", "bcd" }, { "e", "too" } }, s2);
             }
         }
 
@@ -541,6 +544,23 @@ namespace HDFPInvokeDotNet.Tests
                 Assert.Equal(new[,] { { 3, 4 }, { float.NaN, float.NaN }, { 7, 8 } }, v);
                 Assert.Throws<ArgumentException>(() => r.ReadRows(h, 3, 2, ref v));
             }
+        }
+
+        [Fact]
+        public void ReaderOverloadsCloseWhatTheyCreate()
+        {
+            var def = new CompoundTypeDefinition();
+            def.AddField<int>("id");
+            var f = Write(w =>
+            {
+                H5DatasetID.CreateExtendible(w, "/e", typeof(int), new ulong[] { 2 });
+                H5DatasetID.CreateCompound(w, "/c", def, new ulong[] { 2 });
+            });
+            using (var r = new H5Reader(f)) Assert.Equal(new[] { "c", "e" }, r.GetDatasetNames("/"));
+            // The C library refuses to truncate a file that an open handle still keeps open.
+            long again = H5F.create(f, H5F.ACC_TRUNC);
+            Assert.True(again >= 0);
+            H5F.close(again);
         }
     }
 }

@@ -14,6 +14,7 @@ namespace HDF.PInvoke
         public enum iter_order_t { NATIVE = 2 }
 
         [DllImport(Lib)] static extern int H5open();
+        [DllImport(Lib, EntryPoint = "H5free_memory")] public static extern int free_memory(IntPtr mem);
         [DllImport("libdl.so.2")] static extern IntPtr dlopen(string file, int mode);
         [DllImport("libdl.so.2")] static extern IntPtr dlsym(IntPtr handle, string name);
 

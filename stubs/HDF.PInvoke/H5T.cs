@@ -9,6 +9,7 @@ namespace HDF.PInvoke
     {
         public static readonly long IEEE_F32LE = H5.Global("H5T_IEEE_F32LE_g");
         public static readonly long IEEE_F64LE = H5.Global("H5T_IEEE_F64LE_g");
+        public static readonly long NATIVE_SHORT = H5.Global("H5T_NATIVE_SHORT_g");
         public static readonly long NATIVE_INT = H5.Global("H5T_NATIVE_INT_g");
         public static readonly long NATIVE_LLONG = H5.Global("H5T_NATIVE_LLONG_g");
         public static readonly long NATIVE_B8 = H5.Global("H5T_NATIVE_B8_g");
