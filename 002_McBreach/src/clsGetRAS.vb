@@ -305,7 +305,7 @@ Partial Public Class clsGetRAS
                     End While
                 End With
                 sr.Close()
-                If InStr(Path & RASName & "." & Plans(i - 1).FlowFile, "q") Then
+                If InStr(Plans(i - 1).FlowFile, "q") Then
                     'the flow file type is quasi-UnsteadyFlow
                     Dim xr As XmlTextReader = Nothing
                     xr = New XmlTextReader(Path & RASName & "." & Plans(i - 1).FlowFile)
@@ -316,14 +316,16 @@ Partial Public Class clsGetRAS
                         Select Case xr.NodeType
                             Case XmlNodeType.Element
                                 If xr.Name = "Data" Then
-                                    ' The title is the first attribute of the node that follows
-                                    ' the "Data" element, not of the element itself. If that node
-                                    ' has no attributes the title stays Nothing.
+                                    ' The title is the first attribute of the element that
+                                    ' follows the "Data" element, not of the element itself. If
+                                    ' that element has no attributes the title stays Nothing.
                                     xr.Read()
-                                    Plans(i - 1).FlowTitle = xr.GetAttribute((0))
+                                    xr.MoveToContent()
+                                    If xr.AttributeCount > 0 Then Plans(i - 1).FlowTitle = xr.GetAttribute((0))
                                 End If
                         End Select
                     End While
+                    xr.Close()
                 Else
                     Dim sr2 As New StreamReader(Path & RASName & "." & Plans(i - 1).FlowFile) 'get the flow title
                     With SE
@@ -427,6 +429,7 @@ Partial Public Class clsGetRAS
                     End While
                 End If
             End With
+            sr.Close()
 
         Catch ex As Exception
             ' Any failure here, including a missing file or a short field list, shows this message
@@ -448,8 +451,7 @@ Partial Public Class clsGetRAS
             Call HRC.Project_Close()
             For i = 0 To (InData.nRiver - 1)
                 ' River IDs count from 1, so a matched RASID is never 0. A river name with no
-                ' match keeps its old RASID, which is 0 on a fresh structure, and any controller
-                ' error is ignored without a message.
+                ' match keeps its old RASID, which is 0 on a fresh structure.
                 For j = 1 To n
                     If InData.River(i).RiverName = oRivArray(j) Then
                         InData.River(i).RASID = j
@@ -458,7 +460,7 @@ Partial Public Class clsGetRAS
             Next
 
         Catch ex As Exception
-
+            MsgBox("Could not read the HEC-RAS rivers.  " & ex.Message)
         End Try
 
     End Sub
@@ -606,21 +608,21 @@ Partial Public Class clsGetRAS
                 End If
             Case 7 'temperature
                 If ToEnglish = True And SIUnits = True Then
-                    ConvertUnits = x * 3.28
-                ElseIf ToEnglish = True And SIUnits = False Then
-                    ConvertUnits = x
-                ElseIf ToEnglish = False And SIUnits = True Then
-                    ConvertUnits = x / 3.28
-                ElseIf ToEnglish = False And SIUnits = False Then
-                    ConvertUnits = x
-                End If
-            Case 8 'sedload
-                If ToEnglish = True And SIUnits = True Then
                     ConvertUnits = 32 + 1.8 * x
                 ElseIf ToEnglish = True And SIUnits = False Then
                     ConvertUnits = x
                 ElseIf ToEnglish = False And SIUnits = True Then
                     ConvertUnits = (x - 32) / 1.8
+                ElseIf ToEnglish = False And SIUnits = False Then
+                    ConvertUnits = x
+                End If
+            Case 8 'sedload
+                If ToEnglish = True And SIUnits = True Then
+                    ConvertUnits = x
+                ElseIf ToEnglish = True And SIUnits = False Then
+                    ConvertUnits = x
+                ElseIf ToEnglish = False And SIUnits = True Then
+                    ConvertUnits = x
                 ElseIf ToEnglish = False And SIUnits = False Then
                     ConvertUnits = x
                 End If

@@ -226,8 +226,8 @@ Public Class clsStringEditors
     End Function
     Function GetFileNameOnly(ByVal FullFile As String) As String
         Dim X As String
-        Dim ExtLoc As Long
-        Dim PathLoc As Long
+        Dim ExtLoc As Long = Len(FullFile)
+        Dim PathLoc As Long = -1
         Dim Repeat As Long
         Dim CurrentLoc As Long
 
@@ -251,6 +251,8 @@ Public Class clsStringEditors
             Next Repeat
             ' For "C:\dir\name.txt", ExtLoc is 11 (last dot) and PathLoc is 6 (last backslash).
             ' BetweenLoc is "C:\dir\name" and the result is "name".
+            ' A name with no dot of its own, such as "C:\d.x\name", keeps its whole length.
+            If ExtLoc < PathLoc Then ExtLoc = Len(FullFile)
             Dim BetweenLoc As String = Left(FullFile, ExtLoc)
             GetFileNameOnly = Right(BetweenLoc, Len(BetweenLoc) - PathLoc - 1)
         Catch ex As Exception
@@ -262,7 +264,7 @@ Public Class clsStringEditors
         Dim I As Long
         Dim X As String
         Dim CurrentLoc As Long
-        Dim PathLoc As Long
+        Dim PathLoc As Long = -1
 
         GetFileNameAndExtOnly = Nothing
         Try
@@ -285,7 +287,7 @@ Public Class clsStringEditors
         Dim I As Long
         Dim X As String
         Dim CurrentLoc As Long
-        Dim PathLoc As Long
+        Dim PathLoc As Long = -1
 
         GetPathOnly = Nothing
         Try
@@ -307,9 +309,9 @@ Public Class clsStringEditors
     Function GetExtension(ByVal FullFile As String) As String
         Dim f As Integer
 
-        ' InStr is 1-based and finds the first dot. "name.txt" gives "txt" without the dot,
-        ' "a.b.txt" gives "b.txt", and text with no dot is returned whole.
-        f = InStr(FullFile, ".")
+        ' InStrRev is 1-based and finds the last dot. "name.txt" gives "txt" without the dot,
+        ' "a.b.txt" gives "txt", and text with no dot is returned whole.
+        f = InStrRev(FullFile, ".")
         GetExtension = Right(FullFile, Len(FullFile) - f)
     End Function
     Function GetRootDirectory(ByVal FullFile As String) As String
@@ -366,13 +368,13 @@ Public Class clsStringEditors
         ReDim Part(1000)
         FindSpaces(DataLine, SpacePos, NumSpaces)
 
-        ' FindSpaces records only the first space of each run, so the rest of a run stays at the
-        ' front of the next part. "a  b c" gives "a", " b" and "c".
+        ' FindSpaces records only the first space of each run, so the rest of a run is trimmed
+        ' from the front of the next part. "a  b c" gives "a", "b" and "c".
         For n = 1 To NumSpaces
-            Part(n) = Mid(DataLine, SpacePos(n - 1) + 1, SpacePos(n) - SpacePos(n - 1) - 1)
+            Part(n) = LTrim(Mid(DataLine, SpacePos(n - 1) + 1, SpacePos(n) - SpacePos(n - 1) - 1))
         Next n
 
-        Part(n) = Right(DataLine, Len(DataLine) - SpacePos(NumSpaces))
+        Part(n) = LTrim(Right(DataLine, Len(DataLine) - SpacePos(NumSpaces)))
         ParseStringbySpaces = NumSpaces + 1
     End Function
     Function ParseStringbyEights(ByVal DataLine As String, ByRef Part() As String) As Long
@@ -380,9 +382,8 @@ Public Class clsStringEditors
         Dim NumParts As Long
         Dim n As Long
 
-        ' Len / 8 is a floating division rounded to a Long (banker's rounding). A trailing partial
-        ' field counts only when that rounds up: 12 characters give 2 parts, 20 give 2.
-        NumParts = Len(DataLine) / 8
+        ' A trailing partial field counts as a part: 12 characters give 2 parts, 20 give 3.
+        NumParts = Math.Ceiling(Len(DataLine) / 8)
         ReDim Pos(NumParts)
         ReDim Part(NumParts)
         For n = 0 To NumParts - 1
@@ -399,7 +400,7 @@ Public Class clsStringEditors
         Dim NumParts As Long
         Dim n As Long
 
-        NumParts = Len(DataLine) / 16
+        NumParts = Math.Ceiling(Len(DataLine) / 16)
         ReDim Pos(NumParts)
         ReDim Part(NumParts)
         For n = 0 To NumParts - 1
@@ -444,12 +445,12 @@ Public Class clsStringEditors
         End If
     End Function
     Function IntegerVal(ByRef X As String) As Integer
-        If IsNumeric(X) Then
-            ' CInt rounds to the nearest even integer on .5 and throws on values outside the
-            ' Integer range.
+        If IsNumeric(X) AndAlso Math.Abs(Val(X)) <= Integer.MaxValue Then
+            ' CInt rounds to the nearest even integer on .5.
             IntegerVal = CInt(X)
         Else
-            ' Nothing is 0 for Integer, so non-numeric text cannot be told apart from "0".
+            ' Nothing is 0 for Integer, so non-numeric text, or a number outside the Integer
+            ' range, cannot be told apart from "0".
             IntegerVal = Nothing
         End If
     End Function

@@ -27,12 +27,11 @@ Public Class frmInflows
             ' SelectedHydrograph is one-based, so it is shifted to the zero-based combo index.
             ' Setting SelectedIndex raises cboFlowHydrograph_SelectedIndexChanged, which writes
             ' the same one-based value back.
-            If .SelectedHydrograph > 0 Then
+            If .SelectedHydrograph > 0 And .SelectedHydrograph <= .nInflowHydrographs Then
                 cboFlowHydrograph.SelectedIndex = .SelectedHydrograph - 1
-            Else
-                ' Zero or less means nothing was chosen yet, so the first hydrograph is taken. If
-                ' the flow file gave no hydrographs, index 0 is out of range and raises
-                ' ArgumentOutOfRangeException.
+            ElseIf cboFlowHydrograph.Items.Count > 0 Then
+                ' Zero or less, or one past the list, means nothing is chosen, so the first
+                ' hydrograph is taken. A flow file with no hydrographs leaves nothing to take.
                 cboFlowHydrograph.SelectedIndex = 0
             End If
         End With
@@ -44,29 +43,29 @@ Public Class frmInflows
     End Sub
 
     ''' <summary>
-    ''' Copies the current control state into McBreach.Flows in one pass. The text boxes are
-    ''' assigned to Double fields by implicit conversion.
+    ''' Copies the current control state into McBreach.Flows in one pass. The hydrograph is stored
+    ''' one-based, and a blank text box gives the undefined value.
     ''' </summary>
     Sub Inflows()
         Dim se As New clsStringEditors
         With McBreach.Flows
             .nInflowHydrographs = cboFlowHydrograph.Items.Count()
-            .SelectedHydrograph = cboFlowHydrograph.SelectedIndex
-            .SelectedHydrographName = cboFlowHydrograph.SelectedText
+            .SelectedHydrograph = cboFlowHydrograph.SelectedIndex + 1
+            .SelectedHydrographName = cboFlowHydrograph.Text
             .FlowMode = cboFlowMode.SelectedIndex
             .FlowDist = cboFlowDist.SelectedIndex
             '
-            .FlowMin = txtFlowMin.Text
-            .FlowMax = txtFlowMax.Text
-            .FlowMean = txtFlowMean.Text
-            .FlowStdDev = txtFlowSD.Text
+            .FlowMin = se.DoubleVal(txtFlowMin.Text)
+            .FlowMax = se.DoubleVal(txtFlowMax.Text)
+            .FlowMean = se.DoubleVal(txtFlowMean.Text)
+            .FlowStdDev = se.DoubleVal(txtFlowSD.Text)
             '
             .DurationMode = cboDurationMode.SelectedIndex
             .DurationDist = cboDurationDist.SelectedIndex
-            .DurationMin = txtDurationMin.Text
-            .DurationMax = txtDurationMax.Text
-            .DurationMean = txtDurationMean.Text
-            .DurationStdDev = txtDurationSD.Text
+            .DurationMin = se.DoubleVal(txtDurationMin.Text)
+            .DurationMax = se.DoubleVal(txtDurationMax.Text)
+            .DurationMean = se.DoubleVal(txtDurationMean.Text)
+            .DurationStdDev = se.DoubleVal(txtDurationSD.Text)
         End With
     End Sub
 

@@ -361,9 +361,8 @@ Partial Friend Class frmMain
         ' project-file pass stores when it matches Current Plan against the Plan File entries.
         mStructures.McBreach.PlanSelectID = CStr(cboRasPlan.SelectedIndex)
         ' Keeps all but the first six characters of the plan text. For example, a 10-character
-        ' entry leaves its last 4. The text must be at least six characters long, because a
-        ' shorter one gives Right a negative length and Right throws.
-        mStructures.McBreach.PlanSelectName = Microsoft.VisualBasic.Right(mStructures.McBreach.PlanSelect, Len(mStructures.McBreach.PlanSelect) - 6)
+        ' entry leaves its last 4, and a shorter or empty text leaves nothing.
+        mStructures.McBreach.PlanSelectName = Mid(mStructures.McBreach.PlanSelect, 7)
         ReadRASGeometry()
         PopulateDamCombo()
         InputChanged()
@@ -392,13 +391,13 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub lblMcBreachProject_MouseHover(sender As Object, e As EventArgs) Handles lblMcBreachProject.MouseHover
-        ' A new tooltip is attached each time the mouse hovers, so the full project path shows
+        ' The tooltip is set again each time the mouse hovers, so the full project path shows
         ' even when the label is cut short.
         MakeToolTip(lblMcBreachProject, mStructures.McBreach.McBreachPathProject)
     End Sub
     Private Sub MakeToolTip(ByVal obj As Object, ByVal x As String)
         'these values are milliseconds aka 5000 = 5 seconds
-        Dim tt As New ToolTip With {
+        Static tt As New ToolTip With {
             .AutoPopDelay = 5000,
             .InitialDelay = 500,
             .ReshowDelay = 500

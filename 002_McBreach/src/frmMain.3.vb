@@ -602,18 +602,20 @@ Partial Friend Class frmMain
                 Else
                     lastRunningMeanSum = lastRunningMeanSum + McBreach.Out.PeakQ(imcb)
                     McBreach.Out.RunningMean(imcb) = lastRunningMeanSum / imcb
-                    ' Deviations are taken from the running mean as it stands now, not from a
-                    ' final mean, and divided by n. For example, with peaks 100 then 200, the mean
-                    ' at n = 2 is 150, the variance is 50^2 / 2 = 1250 and the SD is about 35.36.
-                    lastRunningVariance += (McBreach.Out.PeakQ(imcb) - McBreach.Out.RunningMean(imcb)) ^ 2
-                    lastRunningSkew += (McBreach.Out.PeakQ(imcb) - McBreach.Out.RunningMean(imcb)) ^ 3
-                    lastRunningKurtosis += (McBreach.Out.PeakQ(imcb) - McBreach.Out.RunningMean(imcb)) ^ 4
+                    ' Every peak so far is taken again from the mean as it stands now, and the sums
+                    ' are divided by n. For example, with peaks 100 then 200, the mean at n = 2 is
+                    ' 150, the variance is (50^2 + 50^2) / 2 = 2500 and the SD is 50.
+                    lastRunningVariance = 0 : lastRunningSkew = 0 : lastRunningKurtosis = 0
+                    For k As Integer = 1 To imcb
+                        lastRunningVariance += (McBreach.Out.PeakQ(k) - McBreach.Out.RunningMean(imcb)) ^ 2
+                        lastRunningSkew += (McBreach.Out.PeakQ(k) - McBreach.Out.RunningMean(imcb)) ^ 3
+                        lastRunningKurtosis += (McBreach.Out.PeakQ(k) - McBreach.Out.RunningMean(imcb)) ^ 4
+                    Next
 
                     McBreach.Out.RunningVariance(imcb) = lastRunningVariance / imcb
                     McBreach.Out.RunningStdDev(imcb) = McBreach.Out.RunningVariance(imcb) ^ 0.5
                     ' Skewness = m3 / m2^1.5, and excess kurtosis = m4 / m2^2 - 3. With the same
-                    ' two peaks, skew = 62500 / 44194 ≈ 1.414 and kurtosis = 3125000 / 1562500 - 3
-                    ' = -1.
+                    ' two peaks, skew = 0 and kurtosis = 6250000 / 6250000 - 3 = -2.
                     McBreach.Out.RunningSkew(imcb) = (lastRunningSkew / imcb) / ((lastRunningVariance / imcb) ^ (3 / 2))
                     McBreach.Out.RunningKurtosis(imcb) = (lastRunningKurtosis / imcb) / ((lastRunningVariance / imcb) ^ 2) - 3
 

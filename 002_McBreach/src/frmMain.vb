@@ -347,7 +347,7 @@ Partial Class frmMain
     Dim SE As New clsStringEditors
     Dim SR As New System.IO.StreamReader(LogFile)
     Dim st As String = SR.ReadLine
-    Dim n, k As Integer
+    Dim n, k, j As Integer
     Dim InBlock As Boolean
     Dim First, Last As Double
     With Prev
@@ -395,9 +395,12 @@ Partial Class frmMain
         MeanSum += .PeakQ(k)
         .RunningMean(k) = MeanSum / k
         If k > 1 Then
-          VarSum += (.PeakQ(k) - .RunningMean(k)) ^ 2
-          SkewSum += (.PeakQ(k) - .RunningMean(k)) ^ 3
-          KurtSum += (.PeakQ(k) - .RunningMean(k)) ^ 4
+          VarSum = 0 : SkewSum = 0 : KurtSum = 0
+          For j = 1 To k
+            VarSum += (.PeakQ(j) - .RunningMean(k)) ^ 2
+            SkewSum += (.PeakQ(j) - .RunningMean(k)) ^ 3
+            KurtSum += (.PeakQ(j) - .RunningMean(k)) ^ 4
+          Next
           .RunningVariance(k) = VarSum / k
           .RunningStdDev(k) = .RunningVariance(k) ^ 0.5
           .RunningSkew(k) = (SkewSum / k) / ((VarSum / k) ^ (3 / 2))

@@ -35,7 +35,10 @@ Public Class frmSDHelp
     End Sub
 
     Private Sub btnCompute_Click(sender As System.Object, e As System.EventArgs) Handles btnCompute.Click
-        ' CDbl throws if any of the three boxes is empty.
+        If Not (IsNumeric(txtMean.Text) And IsNumeric(txtSDFactor.Text) And IsNumeric(txtMeanPlusSD.Text)) Then
+            MsgBox("Please enter a number in each of the three boxes.")
+            Exit Sub
+        End If
         Dim mean As Double = CDbl(txtMean.Text)
         Dim sdMult As Double = CDbl(txtSDFactor.Text)
         Dim meanSDValue As Double = CDbl(txtMeanPlusSD.Text)

@@ -396,7 +396,10 @@ Module mFunctions
                 Next ValueIndex
             Else
                 MsgBox("The first line of the .smp file is not formatted correctly.  It should read Inv,B,LSS,RSS,Tf,Init,Cd,Prog,Cpipe,ElPipe.")
+                sr.Close()
+                Exit Function
             End If
+            sr.Close()
             'compute mean and stanard deviation
             xMean = xSum / xCubeSum
             ProgWind.AddText("Computed Mean = " & Math.Round(xMean, 3) & ".")

@@ -411,6 +411,8 @@ Module mProcedures
             RenameDataFile(RASPlanFileTemp, RASPlanFileToWrite)
 
         Catch ex As Exception
+            SR1.Close()
+            SR2.Close()
             MsgBox("Could not read the HEC-RAS plan file.  " & "Make sure the plan file is not " & "corrupted and is saved in HEC-RAS Version 5.0.3.")
         End Try
     End Sub
@@ -487,9 +489,9 @@ Module mProcedures
         ' and NewHydro.Flows keeps the original values that the interpolation reads. Do not resize
         ' or write NewHydro.Flows before the loop.
         NewHydro = TransformedHydrograph
-        ' An undefined multiplier is treated as 0.
+        ' An undefined multiplier is treated as 1, which leaves the durations as they are.
         If DurationMult = UndefinedDouble Then
-            DurationMult = 0
+            DurationMult = 1
         End If
         dtIncrement = TransformedHydrograph.IntervalInSeconds * DurationMult  'Multiply increment by the Duration Multiplier
 
@@ -1157,6 +1159,7 @@ Module mProcedures
             End With
 
         Catch ex As Exception
+            SR1.Close()
             MsgBox("Could not read the sample file.  Please check the format of the sample file and try again.")
             BailOut = True
         End Try
@@ -1730,11 +1733,13 @@ RenameErr:
             HecObj.QuitRas()
             C.CloseRAS()
         Catch ex As Exception
-
+            C.CloseRAS()
+            ErrMsg = ex.Message
         End Try
 
-        ' Any exception from the controller is swallowed. Success then stays False, and 0 is
-        ' stored below for this sample's flow, stage and time.
+        ' A failed read is reported. Success then stays False, and 0 is stored below for this
+        ' sample's flow, stage and time.
+        If Not Success Then MsgBox("Could not read the HEC-RAS output for sample " & SampleCount & ".  " & ErrMsg)
         If Success Then
             For J = 1 To NumProfiles
                 If QToSend(J) > MaxQ Then
@@ -1948,11 +1953,11 @@ RenameErr:
             .ToolTip1.SetToolTip(.txtCdStdDev, Unit(Ucode.Dimensionless))
             .ToolTip1.SetToolTip(.txtCdValue, Unit(Ucode.Dimensionless))
             .lblCdUnits.Text = Unit(Ucode.Dimensionless)
-            .ToolTip1.SetToolTip(.txtCdMax, "")
-            .ToolTip1.SetToolTip(.txtCdMin, "")
-            .ToolTip1.SetToolTip(.txtCdMean, "")
-            .ToolTip1.SetToolTip(.txtCdStdDev, "")
-            .ToolTip1.SetToolTip(.txtCdValue, "")
+            .ToolTip1.SetToolTip(.txtProgMax, "")
+            .ToolTip1.SetToolTip(.txtProgMin, "")
+            .ToolTip1.SetToolTip(.txtProgMean, "")
+            .ToolTip1.SetToolTip(.txtProgStdDev, "")
+            .ToolTip1.SetToolTip(.cboProgTypes, "")
             .lblProgUnits.Text = ""
 
             'Piping

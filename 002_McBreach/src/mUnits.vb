@@ -111,16 +111,17 @@ Module mUnits
                 If ToEnglish = False And SIUnits = True Then ConvertUnits = x / 0.00328 ' Convert ft to mm
                 If ToEnglish = False And SIUnits = False Then ConvertUnits = x
             Case 7
-                If ToEnglish = True And SIUnits = True Then ConvertUnits = x * 3.28
-                If ToEnglish = True And SIUnits = False Then ConvertUnits = x
-                If ToEnglish = False And SIUnits = True Then ConvertUnits = x / 3.28
-                If ToEnglish = False And SIUnits = False Then ConvertUnits = x
-            Case 8
                 ' This is an offset conversion, not a plain factor, so 0 does not map to 0.
                 ' Example: 20 C gives 32 + 36 = 68 F, and (68 - 32) / 1.8 gives back 20.
                 If ToEnglish = True And SIUnits = True Then ConvertUnits = 32 + 1.8 * x 'Convert C to F
                 If ToEnglish = True And SIUnits = False Then ConvertUnits = x
                 If ToEnglish = False And SIUnits = True Then ConvertUnits = (x - 32) / 1.8
+                If ToEnglish = False And SIUnits = False Then ConvertUnits = x
+            Case 8
+                ' ton/day in both systems.
+                If ToEnglish = True And SIUnits = True Then ConvertUnits = x
+                If ToEnglish = True And SIUnits = False Then ConvertUnits = x
+                If ToEnglish = False And SIUnits = True Then ConvertUnits = x
                 If ToEnglish = False And SIUnits = False Then ConvertUnits = x
             Case 9
                 If ToEnglish = True And SIUnits = True Then ConvertUnits = x * 0.02089 ' Convert N/m2 to lb/ft2

@@ -106,6 +106,9 @@ Public Class ComputeTests
         Dim stats = File.ReadAllLines(McBreachFile & "Stats.out")
         Assert.Equal(7, stats.Length)
         Assert.InRange(Val(stats(6).Substring(16, 8)) - peaks.Average(), -0.51, 0.51)
+        Dim q = McBreach.Out.PeakQ.Skip(1)
+        Dim sd = Math.Sqrt(q.Select(Function(x) (x - q.Average()) ^ 2).Average())
+        Assert.Equal("Std. Deviation = " & Math.Round(sd, 2), Application.OpenForms.OfType(Of frmCompute).Last().lblRunningSD.Text)
     End Sub
 
     <Fact>
@@ -235,8 +238,8 @@ Public Class ComputeTests
             Assert.Equal({980.5, 2, 1, 1.5, 50, 1000, 2.6, 0.7, 0.5, 974.65, 1.1},
                          {prev.InvOut, prev.BOut, prev.LSSOut, prev.RSSOut, prev.TfOut, prev.InitOut, prev.CdOut, prev.ProgOut, prev.CpipeOut, prev.ElPipeOut, prev.InflowMultOut}.Select(Function(o) o.Sample(1)))
             Assert.Equal({60.0, 2, 990}, {prev.BOut, prev.TfOut, prev.ElPipeOut}.Select(Function(o) o.Sample(2)))
-            Assert.Equal({300.0, 2500, 125000, 6250000}, {m, v, s, k})
-            Assert.Equal({150, 35.35534, 1.41421, -1}, {prev.RunningMean(2), prev.RunningStdDev(2), prev.RunningSkew(2), prev.RunningKurtosis(2)}.Select(Function(x) Math.Round(x, 5)))
+            Assert.Equal({300.0, 5000, 0, 12500000}, {m, v, s, k})
+            Assert.Equal({150.0, 50, 0, -2}, {prev.RunningMean(2), prev.RunningStdDev(2), prev.RunningSkew(2), prev.RunningKurtosis(2)})
             Assert.Equal(25, w.lstMessages.Items.Count)
             Assert.Equal("Read 2 realizations of the previous simulation.", w.lstMessages.Items(24))
         End Using

@@ -249,6 +249,15 @@ Public Class MainWindowTests
         Click(main.btnOpenRAS, Project())
         Click(main.btnInflows)
         Assert.Equal({"Dam Creek, Main, 1000"}, Opened(Of frmInflows).cboFlowHydrograph.Items.Cast(Of String))
+        ' The chosen hydrograph is kept one-based by its location; blank boxes give the undefined value.
+        Opened(Of frmInflows).Inflows()
+        Assert.Equal({1.0, UndefinedDouble, UndefinedDouble}, {McBreach.Flows.SelectedHydrograph, McBreach.Flows.FlowMin, McBreach.Flows.DurationStdDev})
+        Assert.Equal("Dam Creek, Main, 1000", McBreach.Flows.SelectedHydrographName)
+        Opened(Of frmInflows).Close()
+        ' A flow file with no inflow hydrograph opens the window with an empty list.
+        IO.File.WriteAllText(Path.Combine(dir, "DamTest.u01"), "Flow Title=Dry" & vbLf)
+        Click(main.btnInflows)
+        Assert.Empty(Opened(Of frmInflows).cboFlowHydrograph.Items)
     End Sub
 
     <Fact>
@@ -258,6 +267,8 @@ Public Class MainWindowTests
         f.txtMean.Text = "10" : f.txtSDFactor.Text = "2" : f.txtMeanPlusSD.Text = "16"
         f.btnCompute.PerformClick()
         Assert.Equal("3", f.txtStdDev.Text)
+        f.txtMean.Text = ""
+        Assert.Equal("Please enter a number in each of the three boxes.", Click(f.btnCompute))
     End Sub
 
     <Fact>
