@@ -3,7 +3,7 @@
 ''' </summary>
 Public NotInheritable Class frmAbout
 
-    Private Sub AboutBox1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmAbout_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
 
@@ -11,10 +11,7 @@ Public NotInheritable Class frmAbout
         System.Diagnostics.Process.Start("www.consulting.example")
     End Sub
 
-    ''' <summary>
-    ''' Handles clause, not method name, ties this to lnklblDalbenor.
-    ''' </summary>
-    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnklblDalbenor.LinkClicked
+    Private Sub lnklblDalbenor_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnklblDalbenor.LinkClicked
         System.Diagnostics.Process.Start("www.engineering.example")
     End Sub
 

@@ -599,7 +599,6 @@ Public Class frmInflows
         ' InflowHydrograph is filled from index 1, with slot 0 left from the reset on load, so
         ' combo position 0 maps to hydrograph 1.
         Dim iHydrograph As Integer = cboFlowHydrograph.SelectedIndex + 1
-        Dim iflows As InflowHydrographStruct = McBreach.Flows.InflowHydrograph(iHydrograph)
 
         'Add base flow
         CompleteHydrograph.nHydrograph += 1

@@ -27,9 +27,9 @@ Partial Friend Class frmMain
             Exit Sub
         End If
         Dim clsStringEditor As New clsStringEditors
-        Dim SPH As String = ""
+        Dim RASPlanNum As String = ""
 
-        Dim SPHName As String = ""
+        Dim PlanToRun As String = ""
         Dim Results() As String = Nothing
         '---------------------------------------------------------------------------------
 
@@ -40,10 +40,10 @@ Partial Friend Class frmMain
         clsStringEditor.ParseString(McBreach.PlanSelect, Results) 'Parse the string to get the hdf geometry file name modified to save results as
 
         ' The second token of the parsed plan string is used as the suffix of the results file
-        ' name, so the HDF file read later is RASProjectNameNoExt & SPH & ".hdf".
-        SPH = Results(1)
+        ' name, so the HDF file read later is RASProjectNameNoExt & RASPlanNum & ".hdf".
+        RASPlanNum = Results(1)
 
-        SPHName = McBreach.PlanSelectName 'name of simulation to run
+        PlanToRun = McBreach.PlanSelectName 'name of simulation to run
 
         Dim frmCompute As New frmCompute
         frmCompute.pbarComputeProgress.ForeColor = Color.DarkBlue
@@ -72,7 +72,6 @@ Partial Friend Class frmMain
         lblStatus.Text = "Computing..."
 
         Dim lastCompleteRun As Integer
-        Dim lastRunningMean As Double
         Dim lastRunningMeanSum As Double
         Dim lastRunningVariance As Double
         Dim lastRunningSkew As Double
@@ -105,7 +104,6 @@ Partial Friend Class frmMain
         frmCompute.AddText("")
         ' Index 1 reads the samples from a file. Any other index generates them.
         If cboSampleMethod.SelectedIndex = 1 Then
-            Dim strtTime2 As Date
             lblStatus.Text = "Reading random numbers..."
 
             Dim strtMessage As String = Nothing
@@ -162,7 +160,6 @@ Partial Friend Class frmMain
             '
             ' Initialize computed value arrays here
             '
-            Dim PeakQ As Double
             Dim BotElev As Double
             Dim BotWd As Double
             Dim LSS As Double
@@ -173,19 +170,7 @@ Partial Friend Class frmMain
             Dim Prog As Double
             Dim Cpipe As Double
             Dim ElPipe As Double
-            Dim ComputPipeEl As Double
-            Dim FcntChef As Double
-            Dim PmpFld As Double
-            Dim PmpEl As Double
-            Dim PmpTfrWtr As Double
-            Dim MergBrchElev As Double
-            Dim MergBrchWidth As Double
-            Dim MergLSS As Double
-            Dim MergRSS As Double
-            Dim MergTfw As Double
-            Dim MergCd As Double
-            Dim MergCpipe As Double
-            Dim MergElPipe As Double
+            Dim PeakInflowValue As Double
 
             Dim InflowMultiplierValue As Double = 0
             Dim InflowDurationMultiplierValue As Double = 0
@@ -196,10 +181,6 @@ Partial Friend Class frmMain
             Dim pipingElevLimited As Boolean = False
             Dim PipElev As Double
             Dim RealizationLogStr As String
-            Dim PercDeltaMeanSum As Double
-            Dim PercDeltaSDSum As Double
-            Dim PercDeltaSkewSum As Double
-            Dim PercDeltaKurtSum As Double
 
             Dim FirstTimeShowFlowHydrgraph As Boolean = True
             Dim FirstTimeShowBreachHydrgraph As Boolean = True
@@ -260,7 +241,6 @@ Partial Friend Class frmMain
 
 
             Dim LoopStartTime As Date = Now
-            Dim TempTime As Date
             Dim TempSpan As TimeSpan
             Dim Times(2) As Double
             Dim AvgElapsedTime As String
@@ -338,11 +318,10 @@ Partial Friend Class frmMain
 
                 ' The breach parameters must be written before RunRAS, because every realization
                 ' reuses the same plan files.
-                Call SetBreachData(HECPlanPath, SPH, RasDamID, BotElev, BotWd, LSS,
+                Call SetBreachData(HECPlanPath, RASPlanNum, RasDamID, BotElev, BotWd, LSS,
                                    RSS, Tf, Init, Cd, Prog, Cpipe, ElPipe)
 
 
-                Dim imc As Integer
 
                 Dim InflowHydroData As New InflowHydrographStruct
 
@@ -376,7 +355,7 @@ Partial Friend Class frmMain
 
                     ' Updated only when a multiplier is in use. The log prints it only in that
                     ' case too.
-                    PmpTfrWtr = GetPeakInflowValue(InflowHydroData)
+                    PeakInflowValue = GetPeakInflowValue(InflowHydroData)
                     '--------------------------------------------
                     '--------------------------------------------
                 End If
@@ -390,7 +369,7 @@ Partial Friend Class frmMain
                 ' Run one realization
                 '''''''''''''''''''''''
 
-                clsRAS.RunRAS(HECRASProjectFile, SPHName)
+                clsRAS.RunRAS(HECRASProjectFile, PlanToRun)
 
                 lblStatus.Text = "HEC-RAS finished computing realization #" & imcb & "."
                 frmCompute.Text = "HEC-RAS finished computing realization #" & imcb & "."
@@ -409,7 +388,7 @@ Partial Friend Class frmMain
 
                     Dim InlineStructPathStart As String = "/Results/Unsteady/Output/Output Blocks/DSS Hydrograph Output/Unsteady Time Series/Inline Structures/"
 
-                    Dim filename2 As String = McBreach.RASProjectPath & McBreach.RASProjectNameNoExt & SPH & ".hdf"
+                    Dim filename2 As String = McBreach.RASProjectPath & McBreach.RASProjectNameNoExt & RASPlanNum & ".hdf"
 
 
                     Using reader As New H5Reader(filename2)
@@ -434,7 +413,7 @@ Partial Friend Class frmMain
 
                                 ' The interval is re-read for each matching group, and it
                                 ' describes the breach hydrograph only for plotting.
-                                BreachHydrograph.Interval = GetHydrographOutputInterval(McBreach.RASProjectPath & McBreach.RASProjectNameNoExt & SPH)
+                                BreachHydrograph.Interval = GetHydrographOutputInterval(McBreach.RASProjectPath & McBreach.RASProjectNameNoExt & RASPlanNum)
                                 BreachHydrograph.IntervalInSeconds = GetInflowIntervalInSeconds(BreachHydrograph.Interval)
 
                                 ' nFlows ends as the last index, not the count. For example, 5
@@ -459,7 +438,7 @@ Partial Friend Class frmMain
 
                     Dim LatStructPathStart As String = "/Results/Unsteady/Output/Output Blocks/DSS Hydrograph Output/Unsteady Time Series/Lateral Structures/"
 
-                    Dim filename2 As String = McBreach.RASProjectPath & McBreach.RASProjectNameNoExt & SPH & ".hdf"
+                    Dim filename2 As String = McBreach.RASProjectPath & McBreach.RASProjectNameNoExt & RASPlanNum & ".hdf"
 
 
                     Using reader As New H5Reader(filename2)
@@ -483,7 +462,7 @@ Partial Friend Class frmMain
                                     End If
                                 Next
 
-                                BreachHydrograph.Interval = GetHydrographOutputInterval(McBreach.RASProjectPath & McBreach.RASProjectNameNoExt & SPH)
+                                BreachHydrograph.Interval = GetHydrographOutputInterval(McBreach.RASProjectPath & McBreach.RASProjectNameNoExt & RASPlanNum)
                                 BreachHydrograph.IntervalInSeconds = GetInflowIntervalInSeconds(BreachHydrograph.Interval)
 
                                 For i = 0 To LatStructOutput.GetLength(0) - 1
@@ -507,7 +486,7 @@ Partial Friend Class frmMain
 
                     Dim SA2DPathStart As String = "/Results/Unsteady/Output/Output Blocks/DSS Hydrograph Output/Unsteady Time Series/SA 2D Area Conn/"
 
-                    Dim filename2 As String = McBreach.RASProjectPath & McBreach.RASProjectNameNoExt & SPH & ".hdf"
+                    Dim filename2 As String = McBreach.RASProjectPath & McBreach.RASProjectNameNoExt & RASPlanNum & ".hdf"
 
 
                     Using reader As New H5Reader(filename2)
@@ -543,7 +522,7 @@ Partial Friend Class frmMain
                                     End If
                                 Next
 
-                                BreachHydrograph.Interval = GetHydrographOutputInterval(McBreach.RASProjectPath & McBreach.RASProjectNameNoExt & SPH)
+                                BreachHydrograph.Interval = GetHydrographOutputInterval(McBreach.RASProjectPath & McBreach.RASProjectNameNoExt & RASPlanNum)
                                 BreachHydrograph.IntervalInSeconds = GetInflowIntervalInSeconds(BreachHydrograph.Interval)
 
                                 For i = 0 To SA2DOutput.GetLength(0) - 1
@@ -730,7 +709,7 @@ Partial Friend Class frmMain
                 If McBreach.Flows.UseFlowMultiplier = False And McBreach.Flows.UseDurationMultiplier = False Then
                     frmCompute.AddText("Peak Inflow Value = NA")
                 Else
-                    frmCompute.AddText("Peak Inflow Value = " & Math.Round(PmpTfrWtr, 0))
+                    frmCompute.AddText("Peak Inflow Value = " & Math.Round(PeakInflowValue, 0))
 
                 End If
                 frmCompute.AddText(RealizationLogStr)

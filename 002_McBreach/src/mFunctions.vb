@@ -23,7 +23,6 @@ Module mFunctions
     Public Function IsAnyUndefinedSingle(ByVal x As Single) As Boolean
         IsAnyUndefinedSingle = False
         If x = 3.4E+38F Then IsAnyUndefinedSingle = True
-        If x = 3.4E+38F Then IsAnyUndefinedSingle = True
         If x = Single.PositiveInfinity Then IsAnyUndefinedSingle = True
         If x = 3.4028E+38F Then IsAnyUndefinedSingle = True
         If x = 3.40282E+38F Then IsAnyUndefinedSingle = True
@@ -80,13 +79,11 @@ Module mFunctions
                                   ByVal Mode As Double) As Double
         e = 2.718282
         Dim f As Object = 2.0# / 3.0#
-        Dim LogMean, LogMode, Width, Midpoint As Double
+        Dim Width, Midpoint As Double
         Dim U1, U2, X, Y, Z, RandLogNorm As Double
 
         Width = (f * (LogE(Mean) - LogE(Mode))) ^ 0.5
         Midpoint = LogE(Mean) - Math.Pow(Width, 2) / 2 '(@ln@ ( x ) - (( @_s@ ^2 )/ 2 ))
-        Dim Sigma_sqrd As Double = Math.Pow((Math.Pow(e, Math.Pow(Width, 2)) - 1) * Math.Pow(e, (2 * Midpoint + Math.Pow(Width, 2))) _
-                                            , 0.5)
             U1 = GetRandomNumber()
             U2 = GetRandomNumber()
         X = Math.Pow((-2) * Math.Log(U1), 0.5) * Math.Cos(2 * 3.141592 * U2)
@@ -117,10 +114,8 @@ Module mFunctions
         Dim b As Double = Max
         Dim c As Double = Mode
         Dim i As Double
-        Dim n As Double
         Dim u As Double
         Dim x As Double
-        Dim z As Double
 
         u = GetRandomNumber()
         i = (c - a) / (b - a)
@@ -322,9 +317,7 @@ Module mFunctions
     ''' or ColumnToRead stays 0.
     ''' </summary>
     Public Function ReadRandomSample(ByRef N As Integer, ByRef Values() As Double, ByRef xMean As Double, ByRef xStdDev As Double, ByVal Name As String, ByVal ProgWind As frmCompute) As Boolean
-        Dim Ycord, SecondY, xSum, xCubeSum, xLinearSum, xSquareSum As Double
-        Dim MeanString As String
-        Dim StdDevString As String
+        Dim Ycord, xSum, xCubeSum, xLinearSum, xSquareSum As Double
         Dim ValueIndex, ColumnToRead As Integer
         Dim cStringEdit As New clsStringEditors
 

@@ -10,12 +10,7 @@ Module mProcedures
     ''' are skipped on load.
     ''' </summary>
     Sub SaveMcBreachtoFile()
-        Dim nMC As Integer
-        Dim nRAS As Integer
-        Dim i As Integer
         Dim FN As Short
-        Dim ProbTypeCount As Integer
-        Dim ID As String
         Dim TempFile As String
 
         ' This updates the registry before the file is written, recording McBreachFile as the last
@@ -271,11 +266,7 @@ Module mProcedures
 
     Public Sub SetBreachData(ByVal RASPathProjNoExt As String, ByVal RASPlanNum As String, ByVal BreachLoc As String, ByVal InvVal As Double, ByVal BVal As Double, ByVal LSSVal As Double, ByVal RSSVal As Double, ByVal TfVal As Double, ByVal InitVal As Double, ByVal CdVal As Double, ByVal ProgVal As Double, ByVal CpipeVal As Double, ByVal ElPipeVal As Double)
         'this is the sub that actually changes the HEC-RAS file to have the new breach RAS parameters.
-        Dim fn As Short
-        Dim FN2 As Short
         Dim NewLine As String
-        Dim NewLine2 As String
-        Dim NewLine3 As String
         Dim RASPlanFileToRead As String
         Dim RASPlanFileToWrite As String
         Dim RASPlanFileTemp As String
@@ -285,7 +276,6 @@ Module mProcedures
         Dim BreachLine As String
         Dim fields() As String = Nothing
         Dim ThisBreachLoc As String
-        Dim ArraysDimensioned As Boolean
         Dim BreachLocFound As Boolean
         Dim ProgSimplind As Boolean
 
@@ -423,13 +413,9 @@ Module mProcedures
     Public Sub TransformInflowHydrographValues(ByVal FlowMult As Double, ByRef TransformedHydrograph As InflowHydrographStruct)
         'This will extend the hydrograph with its last value so that the number of flows is a multiple of ten,
         'then multiple all flow values by FlowMult
-        Dim dtIncrement As Double
-        Dim HydroTips() As Double   'temporary vector for holding inflow values
         Dim i As Integer
-        Dim j As Integer
         Dim nOldFlows As Integer
         Dim OldValue As Double
-        Dim NewNumFlows() As Double 'temporary vector for holding new flow values
 
         nOldFlows = TransformedHydrograph.nFlows
         OldValue = TransformedHydrograph.Flows(TransformedHydrograph.nFlows - 1)
@@ -452,15 +438,9 @@ Module mProcedures
         Dim i As Integer  'looping variable
         Dim j As Integer    'looping variable
         Dim dtIncrement As Double 'stretched time increment
-        Dim HydroTips() As Double        'temporary vector for holding inflow values
-        Dim NewNumFlows() As Double     'temporary vector for holding new flow values
         Dim NewHydro As InflowHydrographStruct
-        Dim DeltaTime As Double 'The total time from 0 to the current time
         Dim XNewHydro As Double    'The total time for the breach hydrograph
-        Dim PeakFlow As Double = 0
-        Dim TimeOfPeak As Double
         Dim LastNewDuration As Double 'The last duration of the new hydrograph
-        Dim CurDuration As Double     'The current duration at the time vs. the 
         Dim CurFlow As Double
         Dim XOldHydro() As Double
         Dim IncreasingX As Double
@@ -671,22 +651,12 @@ Module mProcedures
         Dim FN As Short
         Dim C As clsStringEditors
         Dim ErrMessage As String
-        Dim n(20) As Object
-        Dim q As Integer
-        Dim nQ As Integer
-        Dim Rapidsnetfactor As String
-        Dim RapidsMinResInt As String
-        Dim ExitLossCoef As String
-        Dim Manningsn As String
-        Dim InletLossCoef As String
-        Dim InletReynoldsSwitch As String
-        Dim InletRBOD As String
 
-        Dim AaBreachStruct As New McBreachStruct
+        Dim EmptyMcBreach As New McBreachStruct
         ' Replacing McBreach with a new structure clears every field, including Out, RASData and
         ' the values set in SetVariableDefaults. Anything the file does not name stays at its
         ' default, and when a key repeats, the last line read wins.
-        McBreach = AaBreachStruct
+        McBreach = EmptyMcBreach
 
         'Hydrology
         FN = FreeFile()
