@@ -8,7 +8,7 @@ using Xunit;
 
 namespace HDFPInvokeDotNet.Tests
 {
-    /// <summary>One test per library job (L1-L12), then the rules and error paths they rest on.</summary>
+    /// <summary>H5Reader and H5Writer at work, then the rules and error paths they rest on.</summary>
     public class H5Tests : IDisposable
     {
         readonly string _dir = Path.Combine(Path.GetTempPath(), "h5tests-" + Guid.NewGuid().ToString("N"));
@@ -32,7 +32,7 @@ namespace HDFPInvokeDotNet.Tests
         }
 
         [Fact]
-        public void L1_OpensValidatesAndCloses()
+        public void OpensValidatesAndCloses()
         {
             var f = Write(w => w.CreateGroup("/g"));
             File.WriteAllText(F("bad"), "not an HDF5 file");
@@ -43,7 +43,7 @@ namespace HDFPInvokeDotNet.Tests
         }
 
         [Fact]
-        public void L2_ListsAndTestsExistence()
+        public void ListsAndTestsExistence()
         {
             var f = Write(w =>
             {
@@ -70,7 +70,7 @@ namespace HDFPInvokeDotNet.Tests
         }
 
         [Fact]
-        public void L3_DescribesDatasets()
+        public void DescribesDatasets()
         {
             var f = Write(w =>
             {
@@ -91,7 +91,7 @@ namespace HDFPInvokeDotNet.Tests
         }
 
         [Fact]
-        public void L4_ReadsAttributes()
+        public void ReadsAttributes()
         {
             var cube = new float[,,] { { { 1, 2 } }, { { 3, 4 } } };
             var f = Write(w =>
@@ -146,7 +146,7 @@ namespace HDFPInvokeDotNet.Tests
         }
 
         [Fact]
-        public void L5_ReadsWholeDatasets()
+        public void ReadsWholeDatasets()
         {
             var cube = new long[2, 2, 3];
             for (int i = 0; i < cube.Length; i++) cube[i / 6, i / 3 % 2, i % 3] = i;
@@ -179,7 +179,7 @@ namespace HDFPInvokeDotNet.Tests
         }
 
         [Fact]
-        public void L6_ReadsParts()
+        public void ReadsParts()
         {
             var f = Write(w =>
             {
@@ -224,7 +224,7 @@ namespace HDFPInvokeDotNet.Tests
         }
 
         [Fact]
-        public void L7_CreatesOpensRenamesAndDeletes()
+        public void CreatesOpensRenamesAndDeletes()
         {
             var f = F("w");
             using (var w = new H5Writer(f))
@@ -247,7 +247,7 @@ namespace HDFPInvokeDotNet.Tests
         }
 
         [Fact]
-        public void L8_WritesReplacesAndDeletesAttributes()
+        public void WritesReplacesAndDeletesAttributes()
         {
             var f = Write(w =>
             {
@@ -274,7 +274,7 @@ namespace HDFPInvokeDotNet.Tests
         }
 
         [Fact]
-        public void L9_WritesFixedSizeDatasets()
+        public void WritesFixedSizeDatasets()
         {
             var big = Enumerable.Range(0, 1000).Select(i => (double)i).ToArray();
             var f = Write(w =>
@@ -300,7 +300,7 @@ namespace HDFPInvokeDotNet.Tests
         }
 
         [Fact]
-        public void L10_ExtendsAndInserts()
+        public void ExtendsAndInserts()
         {
             var f = Write(w =>
             {
@@ -337,7 +337,7 @@ namespace HDFPInvokeDotNet.Tests
         }
 
         [Fact]
-        public void L11_WritesAndReadsCompoundRecords()
+        public void WritesAndReadsCompoundRecords()
         {
             var def = new CompoundTypeDefinition();
             def.AddField<int>("id");
@@ -401,7 +401,7 @@ namespace HDFPInvokeDotNet.Tests
         }
 
         [Fact]
-        public void L12_CopiesSqueezesAndCompares()
+        public void CopiesSqueezesAndCompares()
         {
             var cube = new float[,,] { { { 1, 2 } } };
             var src = Write(w =>
