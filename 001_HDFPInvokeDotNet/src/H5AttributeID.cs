@@ -8,7 +8,7 @@ namespace HDFPInvokeDotNet
         /// <summary>
         /// long.MinValue marks a handle that was never opened, so Dispose can skip closing it.
         /// </summary>
-        private const long NULLID = -9223372036854775808L;
+        private const long NULLID = long.MinValue;
 
         /// <summary>
         /// AttributeId and SpaceId hold native handles that this object owns. Dispose releases

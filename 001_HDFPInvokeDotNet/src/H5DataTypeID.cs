@@ -7,7 +7,7 @@ namespace HDFPInvokeDotNet
 {
         public class H5DataTypeID : IDisposable
         {
-            private const long NULLID = -9223372036854775808L;
+            private const long NULLID = long.MinValue;
 
             public long TypeId = NULLID;
             public CompoundTypeDefinition CompoundType;

@@ -11,7 +11,7 @@ namespace HDFPInvokeDotNet
         /// long.MinValue marks a handle that was never opened. Dispose closes only the handles that
         /// differ from it.
         /// </summary>
-        private const long NULLID = -9223372036854775808L;
+        private const long NULLID = long.MinValue;
 
         public long DatasetId = NULLID;
         public long SpaceId = NULLID;
