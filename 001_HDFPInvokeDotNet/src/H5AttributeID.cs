@@ -33,9 +33,8 @@ namespace HDFPInvokeDotNet
             H5AttributeID ai = new H5AttributeID();
             ai.ObjectName = objectName;
             ai.AttributeName = attributeName;
-            // objectName is resolved relative to fileId. The two zero arguments select the default
-            // property lists.
-            ai.AttributeId = H5A.open_by_name(fileId, objectName, attributeName, 0L, 0L);
+            // objectName is resolved relative to fileId.
+            ai.AttributeId = H5A.open_by_name(fileId, objectName, attributeName, H5P.DEFAULT, H5P.DEFAULT);
 
             if (needType)
             {
@@ -57,7 +56,7 @@ namespace HDFPInvokeDotNet
             ai.ObjectName = "";
             ai.AttributeName = attributeName;
             // This overload opens the attribute on the object itself, so ObjectName stays empty.
-            ai.AttributeId = H5A.open_by_name(objectId, H5Reader.CURRENT_LOCATION, attributeName, 0L, 0L);
+            ai.AttributeId = H5A.open_by_name(objectId, H5Reader.CURRENT_LOCATION, attributeName, H5P.DEFAULT, H5P.DEFAULT);
 
             if (needType)
             {

@@ -89,7 +89,7 @@ namespace HDFPInvokeDotNet
             // Applies deflate compression at level 1, which is the fastest level. Compression
             // needs a chunked layout, so set_chunk must come first.
             H5P.set_deflate(di.CreatePropertyListId, 1);
-            di.DatasetId = H5D.create(fileId, datasetName, di.DataType.TypeId, di.SpaceId, 0L, di.CreatePropertyListId);
+            di.DatasetId = H5D.create(fileId, datasetName, di.DataType.TypeId, di.SpaceId, H5P.DEFAULT, di.CreatePropertyListId);
             return di;
         }
 
@@ -113,7 +113,7 @@ namespace HDFPInvokeDotNet
             // The fill value is set on the create list before H5D.create, because it cannot be
             // changed afterwards.
             SetDefaultFillValue(type, cParms, datatype.TypeId);
-            var id1 = H5D.create(fileId, datasetName, datatype.TypeId, space, 0L, cParms);
+            var id1 = H5D.create(fileId, datasetName, datatype.TypeId, space, H5P.DEFAULT, cParms);
             // The caller owns the returned handles and must dispose them.
             return new H5DatasetID() { DatasetId = id1, DataType = datatype, SpaceId = space, CreatePropertyListId = cParms };
         }
@@ -151,7 +151,7 @@ namespace HDFPInvokeDotNet
             H5P.set_chunk(cParms, chunking.Length, chunking);
             H5P.set_deflate(cParms, 1);
 
-            var id1 = H5D.create(fileId, datasetName, datatype.TypeId, space, 0L, cParms);
+            var id1 = H5D.create(fileId, datasetName, datatype.TypeId, space, H5P.DEFAULT, cParms);
             return new H5DatasetID() { DatasetId = id1, DataType = datatype, SpaceId = space, CreatePropertyListId = cParms };
         }
 

@@ -14,12 +14,12 @@ namespace HDFPInvokeDotNet
 
         public static H5GroupID Open(long FileId, string groupName)
         {
-            return new H5GroupID() { GroupName = groupName, GroupId = H5G.open(FileId, groupName, 0L) };
+            return new H5GroupID() { GroupName = groupName, GroupId = H5G.open(FileId, groupName, H5P.DEFAULT) };
         }
 
         public static H5GroupID Create(long FileId, string groupName)
         {
-            return new H5GroupID() { GroupName = groupName, GroupId = H5G.create(FileId, groupName, 0L, 0L, 0L) };
+            return new H5GroupID() { GroupName = groupName, GroupId = H5G.create(FileId, groupName, H5P.DEFAULT, H5P.DEFAULT, H5P.DEFAULT) };
         }
 
         public List<string> GetLinkNames(H5O.type_t linkType)

@@ -1118,32 +1118,32 @@ namespace HDFPInvokeDotNet
 
 		private void H5DReadInternal<T>(Int64 datasetId, Int64 typeId, T[] buffer)
 		{
-			H5ReadWriteInternal(buffer, ptr => H5D.read(datasetId, typeId, 0, 0, 0, ptr));
+			H5ReadWriteInternal(buffer, ptr => H5D.read(datasetId, typeId, H5S.ALL, H5S.ALL, H5P.DEFAULT, ptr));
 		}
 
 		private void H5DReadInternal<T>(Int64 datasetId, Int64 typeId, T[,] buffer)
 		{
-			H5ReadWriteInternal(buffer, ptr => H5D.read(datasetId, typeId, 0, 0, 0, ptr));
+			H5ReadWriteInternal(buffer, ptr => H5D.read(datasetId, typeId, H5S.ALL, H5S.ALL, H5P.DEFAULT, ptr));
 		}
 
 		private void H5DReadInternal<T>(Int64 datasetId, Int64 typeId, T[,,] buffer)
 		{
-			H5ReadWriteInternal(buffer, ptr => H5D.read(datasetId, typeId, 0, 0, 0, ptr));
+			H5ReadWriteInternal(buffer, ptr => H5D.read(datasetId, typeId, H5S.ALL, H5S.ALL, H5P.DEFAULT, ptr));
 		}
 
 		private void H5DReadInternal<T>(Int64 datasetId, Int64 typeId, Int64 spaceId, Int64 hyperslabSpaceId, T[] buffer)
 		{
-			H5ReadWriteInternal(buffer, ptr => H5D.read(datasetId, typeId, hyperslabSpaceId, spaceId, 0, ptr));
+			H5ReadWriteInternal(buffer, ptr => H5D.read(datasetId, typeId, hyperslabSpaceId, spaceId, H5P.DEFAULT, ptr));
 		}
 
 		private void H5DReadInternal<T>(Int64 datasetId, Int64 typeId, Int64 spaceId, Int64 hyperslabSpaceId, T[,] buffer)
 		{
-			H5ReadWriteInternal(buffer, ptr => H5D.read(datasetId, typeId, hyperslabSpaceId, spaceId, 0, ptr));
+			H5ReadWriteInternal(buffer, ptr => H5D.read(datasetId, typeId, hyperslabSpaceId, spaceId, H5P.DEFAULT, ptr));
 		}
 
 		private void H5DReadInternal<T>(Int64 datasetId, Int64 typeId, Int64 spaceId, Int64 hyperslabSpaceId, T[,,] buffer)
 		{
-			H5ReadWriteInternal(buffer, ptr => H5D.read(datasetId, typeId, hyperslabSpaceId, spaceId, 0, ptr));
+			H5ReadWriteInternal(buffer, ptr => H5D.read(datasetId, typeId, hyperslabSpaceId, spaceId, H5P.DEFAULT, ptr));
 		}
 
 		public void ReadDataset<T>(string datasetName, ref T[] values)
