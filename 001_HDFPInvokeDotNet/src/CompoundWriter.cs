@@ -58,7 +58,7 @@ namespace HDFPInvokeDotNet
                 for (int i = 0; i < col.Length; i++)
                 {
                     temp = new byte[] { col1[i] };
-                    Buffer.BlockCopy(temp, 0, _buffer, off,temp.Length);;
+                    Buffer.BlockCopy(temp, 0, _buffer, off,temp.Length);
                     // Moves to the same field in the next record. With a record size of 22 and an
                     // offset of 4, the values land at bytes 4, 26, 48 and so on.
                     off += tot;

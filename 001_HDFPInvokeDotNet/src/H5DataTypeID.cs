@@ -91,7 +91,6 @@ namespace HDFPInvokeDotNet
                 }
             }
             // Any type not found in the table is reported as string.
-            long ws = _typeDictionary[typeof(string)];
             if (ndims == 0)
             {
                 return typeof(string);

@@ -289,7 +289,7 @@ namespace HDFPInvokeDotNet
 				using(H5Reader h5r = new H5Reader(filename))
 					return h5r.FileId >= 0;
 			}
-			catch(Exception e)
+			catch(Exception)
 			{
 				return false;
 			}
@@ -327,7 +327,7 @@ namespace HDFPInvokeDotNet
 				int attrNameLength = (int)H5A.get_name_by_idx(objectID, currentLoc, H5.index_t.NAME, H5.iter_order_t.NATIVE, (ulong)i, attrName, (IntPtr)attrName.Length);
 				attrNameLength = attrNameLength + 1;
 
-				if (attrNameLength > (int)attrName.Length)
+				if (attrNameLength > attrName.Length)
 				{
 					attrName = new byte[attrNameLength];
 					H5A.get_name_by_idx(objectID, currentLoc, H5.index_t.NAME, H5.iter_order_t.NATIVE, (ulong)i, attrName, (IntPtr)attrName.Length);
@@ -384,7 +384,7 @@ namespace HDFPInvokeDotNet
 				int attrNameLength = (int)H5A.get_name_by_idx(objectID, currentLoc, H5.index_t.NAME, H5.iter_order_t.NATIVE, (UInt64)i, attrName, (IntPtr)attrName.Length);
 				attrNameLength = attrNameLength + 1;
 
-				if (attrNameLength > (int)attrName.Length)
+				if (attrNameLength > attrName.Length)
 				{
 					attrName = new byte[attrNameLength];
 					H5A.get_name_by_idx(objectID, currentLoc, H5.index_t.NAME, H5.iter_order_t.NATIVE, (UInt64)i, attrName, (IntPtr)attrName.Length);
@@ -472,7 +472,6 @@ namespace HDFPInvokeDotNet
 
 		private Int64[] GetChunkSize(H5DatasetID dataset)
 		{
-			Int64 datasetId = dataset.DatasetId;
 			Int64 spaceId = dataset.SpaceId;
 			Int64 plistId = dataset.CreatePropertyListId;
 
@@ -713,7 +712,6 @@ namespace HDFPInvokeDotNet
 				this.AttributeIntegrityCheck<T>(attr, 0);
 				var objectID = attr.AttributeId;
 				var typeId = attr.DataType.TypeId;
-				var spaceID = attr.SpaceId;
 
 				if (typeof(T) == typeof(string))
 				{
@@ -2198,7 +2196,7 @@ namespace HDFPInvokeDotNet
 			long typeId = H5A.get_type(attrId);
 			long spaceId = H5A.get_space(attrId);
 			var nDims = H5S.get_simple_extent_ndims(spaceId);
-			var type = H5DataTypeID.TypeConvert(typeId, (int)nDims);
+			var type = H5DataTypeID.TypeConvert(typeId, nDims);
 
 			H5A.close(attrId);
 			H5T.close(typeId);

@@ -663,7 +663,7 @@ namespace HDFPInvokeDotNet
             using (H5DatasetID dSetHdl = H5DatasetID.Open(FileId, datasetName, true))
             {
                 // Each call grows the dataset by exactly one record.
-                ulong[] chunkSize = { (ulong)1 };
+                ulong[] chunkSize = { 1 };
                 using (H5HyperslabID hypHdl = H5HyperslabID.AppendElements(dSetHdl, chunkSize))
                 {
                     // The record bytes are built field by field in the order of the compound
@@ -1242,7 +1242,7 @@ namespace HDFPInvokeDotNet
             retVal[1] = (ulong)datasetWidth;
             int bytesPerWidth = datasetWidth * bytesPerVal;
             // The heights clearly differ with each f value we pass in - always start at full height, and then decide that.
-            retVal[0] = (ulong)Convert.ToUInt64(Math.Floor(((double)MaxChunkSizeBytes) / ((double)bytesPerWidth)));
+            retVal[0] = Convert.ToUInt64(Math.Floor(((double)MaxChunkSizeBytes) / ((double)bytesPerWidth)));
             // Clamped to the real height so a small dataset gets one chunk covering all of it, and
             // to at least one row so an over-wide row still gets a legal chunk. A zero width makes
             // bytesPerWidth zero and the division infinite; Convert.ToUInt64 then throws.
@@ -1264,7 +1264,7 @@ namespace HDFPInvokeDotNet
             if (bytesPerHeight < MaxChunkSizeBytes)
             {
                 // The depths clearly differ with each f value we pass in - always start at full height, and then decide that.
-                retVal[0] = (ulong)Convert.ToUInt64(Math.Floor(((double)MaxChunkSizeBytes) / ((double)bytesPerHeight)));
+                retVal[0] = Convert.ToUInt64(Math.Floor(((double)MaxChunkSizeBytes) / ((double)bytesPerHeight)));
                 retVal[0] = Math.Min(retVal[0], (ulong)datasetDepth);
                 retVal[0] = Math.Max(retVal[0], 1); // at least one page.
             }
@@ -1275,7 +1275,7 @@ namespace HDFPInvokeDotNet
                 retVal[0] = 1;
                 // Width is never split here, so a single row wider than MaxChunkSizeBytes still
                 // yields a chunk larger than the limit.
-                retVal[1] = (ulong)Convert.ToUInt64(Math.Floor(((double)MaxChunkSizeBytes) / ((double)bytesPerWidth)));
+                retVal[1] = Convert.ToUInt64(Math.Floor(((double)MaxChunkSizeBytes) / ((double)bytesPerWidth)));
                 retVal[1] = Math.Min(retVal[1], (ulong)datasetHeight);
                 retVal[1] = Math.Max(retVal[1], 1); // at least one page.
             }
