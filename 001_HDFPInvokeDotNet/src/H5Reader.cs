@@ -314,7 +314,6 @@ namespace HDFPInvokeDotNet
 			ASCIIEncoding aEncode = new ASCIIEncoding();
 
 			byte[] attrName = new byte[20];
-			byte[] currentLoc = { (byte)'.' };
 
 			// An object with no attributes gives an empty list.
 			for (int i = 0; i <= numAttributes - 1; i++)
@@ -324,13 +323,13 @@ namespace HDFPInvokeDotNet
 				// is then grown and the name read again. For example, a 25-character name returns
 				// 25, the required size becomes 26, and since 26 exceeds 20 the buffer is
 				// reallocated to 26 bytes.
-				int attrNameLength = (int)H5A.get_name_by_idx(objectID, currentLoc, H5.index_t.NAME, H5.iter_order_t.NATIVE, (ulong)i, attrName, (IntPtr)attrName.Length);
+				int attrNameLength = (int)H5A.get_name_by_idx(objectID, CURRENT_LOCATION_B, H5.index_t.NAME, H5.iter_order_t.NATIVE, (ulong)i, attrName, (IntPtr)attrName.Length);
 				attrNameLength = attrNameLength + 1;
 
 				if (attrNameLength > attrName.Length)
 				{
 					attrName = new byte[attrNameLength];
-					H5A.get_name_by_idx(objectID, currentLoc, H5.index_t.NAME, H5.iter_order_t.NATIVE, (ulong)i, attrName, (IntPtr)attrName.Length);
+					H5A.get_name_by_idx(objectID, CURRENT_LOCATION_B, H5.index_t.NAME, H5.iter_order_t.NATIVE, (ulong)i, attrName, (IntPtr)attrName.Length);
 				}
 
 				// Only attrNameLength bytes are decoded and the terminator is trimmed. Bytes left
@@ -375,19 +374,18 @@ namespace HDFPInvokeDotNet
 			ASCIIEncoding aEncode = new ASCIIEncoding();
 
 			byte[] attrName = new byte[20];
-			byte[] currentLoc = { (byte)'.' };
 
 			for (int i = 0; i <= numAttributes - 1; i++)
 			{
 				// This uses the same grow-and-retry read as GetAttributeNames: the length plus one
 				// for the terminator, with a larger buffer when the first read was truncated.
-				int attrNameLength = (int)H5A.get_name_by_idx(objectID, currentLoc, H5.index_t.NAME, H5.iter_order_t.NATIVE, (UInt64)i, attrName, (IntPtr)attrName.Length);
+				int attrNameLength = (int)H5A.get_name_by_idx(objectID, CURRENT_LOCATION_B, H5.index_t.NAME, H5.iter_order_t.NATIVE, (UInt64)i, attrName, (IntPtr)attrName.Length);
 				attrNameLength = attrNameLength + 1;
 
 				if (attrNameLength > attrName.Length)
 				{
 					attrName = new byte[attrNameLength];
-					H5A.get_name_by_idx(objectID, currentLoc, H5.index_t.NAME, H5.iter_order_t.NATIVE, (UInt64)i, attrName, (IntPtr)attrName.Length);
+					H5A.get_name_by_idx(objectID, CURRENT_LOCATION_B, H5.index_t.NAME, H5.iter_order_t.NATIVE, (UInt64)i, attrName, (IntPtr)attrName.Length);
 				}
 				string name = aEncode.GetString(attrName, 0, attrNameLength).Trim('\0');
 				Type type = GetAttributeType(objectID, name);
