@@ -416,9 +416,9 @@ namespace HDFPInvokeDotNet
 		public int GetNumAttributes(string datasetOrGroupName)
 		{
 			Int64 objectID = H5O.open(FileId, datasetOrGroupName);
-			int nDims = GetNumAttributes(objectID);
+			int numAttributes = GetNumAttributes(objectID);
 			H5O.close(objectID);
-			return nDims;
+			return numAttributes;
 		}
 
 		private int GetNumAttributes(long objID)
@@ -708,7 +708,7 @@ namespace HDFPInvokeDotNet
 			using (H5AttributeID attr = H5AttributeID.Open(FileId, objectName, attributeName, true, true))
 			{
 				this.AttributeIntegrityCheck<T>(attr, 0);
-				var objectID = attr.AttributeId;
+				var attributeId = attr.AttributeId;
 				var typeId = attr.DataType.TypeId;
 
 				if (typeof(T) == typeof(string))
@@ -717,7 +717,7 @@ namespace HDFPInvokeDotNet
 					// A fixed-length string attribute occupies exactly the type size in bytes.
 					// Trailing null padding is trimmed after decoding.
 					var data = new byte[(int)H5T.get_size(typeId)];
-					H5ReadWriteInternal(data, ptr => H5A.read(objectID, typeId, ptr));
+					H5ReadWriteInternal(data, ptr => H5A.read(attributeId, typeId, ptr));
 					value = (T)(object)enc.GetString(data).Trim('\0');
 					return;
 				}
@@ -725,7 +725,7 @@ namespace HDFPInvokeDotNet
 				// The scalar is read through a one-element array because H5ReadWriteInternal pins
 				// arrays only.
 				T[] values = new T[1];
-				H5ReadWriteInternal(values, ptr => H5A.read(objectID, typeId, ptr));
+				H5ReadWriteInternal(values, ptr => H5A.read(attributeId, typeId, ptr));
 				value = values[0];
 			}
 		}
@@ -737,8 +737,8 @@ namespace HDFPInvokeDotNet
 			using (H5AttributeID attr = H5AttributeID.Open(FileId, objectName, attributeName, true, true))
 			{
 				this.AttributeIntegrityCheck<T>(attr, 1);
-				long objectID, typeId, spaceID;
-				attr.GetNativeIDs(out objectID, out typeId, out spaceID);
+				long attributeId, typeId, spaceID;
+				attr.GetNativeIDs(out attributeId, out typeId, out spaceID);
 
 				// values is resized to the full attribute extent before the read. The caller's
 				// array survives only if it already had that length.
@@ -750,12 +750,12 @@ namespace HDFPInvokeDotNet
 					// bytes. ParseString then cuts each string at its first null.
 					int strLength = (int)H5T.get_size(typeId);
 					byte[] allValueBytes = new byte[Convert.ToInt32(size[0]) * strLength];
-					H5ReadWriteInternal(allValueBytes, ptr => H5A.read(objectID, typeId, ptr));
+					H5ReadWriteInternal(allValueBytes, ptr => H5A.read(attributeId, typeId, ptr));
 
 					this.ParseString<T>(size, allValueBytes, strLength, values);
 					return;
 				}
-				H5ReadWriteInternal(values, ptr => H5A.read(objectID, typeId, ptr));
+				H5ReadWriteInternal(values, ptr => H5A.read(attributeId, typeId, ptr));
 			}
 		}
 
@@ -766,8 +766,8 @@ namespace HDFPInvokeDotNet
 			using (H5AttributeID attr = H5AttributeID.Open(FileId, objectName, attributeName, true, true))
 			{
 				this.AttributeIntegrityCheck<T>(attr, 2);
-				long objectID, typeId, spaceID;
-				attr.GetNativeIDs(out objectID, out typeId, out spaceID);
+				long attributeId, typeId, spaceID;
+				attr.GetNativeIDs(out attributeId, out typeId, out spaceID);
 
 				var size = this.EnsureFullSize(spaceID, ref values);
 
@@ -775,12 +775,12 @@ namespace HDFPInvokeDotNet
 				{
 					int strLength = (int)H5T.get_size(typeId);
 					byte[,] allValueBytes = new byte[Convert.ToInt32(size[0]), Convert.ToInt32(size[1]) * strLength];
-					H5ReadWriteInternal(allValueBytes, ptr => H5A.read(objectID, typeId, ptr));
+					H5ReadWriteInternal(allValueBytes, ptr => H5A.read(attributeId, typeId, ptr));
 
 					this.ParseString<T>(size, allValueBytes, strLength, values);
 					return;
 				}
-				H5ReadWriteInternal(values, ptr => H5A.read(objectID, typeId, ptr));
+				H5ReadWriteInternal(values, ptr => H5A.read(attributeId, typeId, ptr));
 			}
 		}
 
@@ -795,12 +795,12 @@ namespace HDFPInvokeDotNet
 			using (H5AttributeID attr = H5AttributeID.Open(FileId, objectName, attributeName, true, true))
 			{
 				this.AttributeIntegrityCheck<T>(attr, 3);
-				long objectID, typeId, spaceID;
-				attr.GetNativeIDs(out objectID, out typeId, out spaceID);
+				long attributeId, typeId, spaceID;
+				attr.GetNativeIDs(out attributeId, out typeId, out spaceID);
 
 				var size = this.EnsureFullSize(spaceID, ref values);
 
-				H5ReadWriteInternal(values, ptr => H5A.read(objectID, typeId, ptr));
+				H5ReadWriteInternal(values, ptr => H5A.read(attributeId, typeId, ptr));
 			}
 		}
 
