@@ -1947,10 +1947,8 @@ namespace HDFPInvokeDotNet
 				// advanced by structSize after every record.
 				for (int record = 0; record < numRecords; record++)
 				{
-					/// <summary>
-					/// BitConverter decodes in the byte order of the running machine. This matches
-					/// the buffer because it was read with the dataset's own type id.
-					/// </summary>
+					// BitConverter decodes in the byte order of the running machine. This matches
+					// the buffer because it was read with the dataset's own type id.
 					if (t == typeof(byte))
 					{
 						((byte[])data)[record] = bytes[dataOffset];

@@ -1176,7 +1176,7 @@ namespace HDFPInvokeDotNet
         #endregion
         #endregion
 
-        #region General tilities
+        #region General utilities
         /// <summary>
         /// Optimal chunking is only used for the classes that don't allow you to set the chunk size - all others must have their own strategy for chunking
         /// Mainly for SingleWrite - which is intended to only write normally, and does not allow you to configure the chunk size.
