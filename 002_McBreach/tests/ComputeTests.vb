@@ -1,7 +1,7 @@
 Imports System.Globalization
 
 ''' <summary>
-''' M11-M14, M17: Compute through btnCompute_Click and the menu on a copy of the test HEC-RAS
+''' Compute through btnCompute_Click and the menu on a copy of the test HEC-RAS
 ''' project run by the RAS507 stand-in, read back from the files the run writes; then the sampling,
 ''' log read-back and statistics rules the compute rests on.
 ''' </summary>

@@ -2,7 +2,7 @@ Imports System.Globalization
 Imports System.Threading
 
 ''' <summary>
-''' M2-M10, M14-M16: the main window's menu items, buttons and inputs, driven through its own
+''' The main window's menu items, buttons and inputs, driven through its own
 ''' handlers on a fresh default instance (the one SetUnitsInForms addresses), dialogs answered by
 ''' Dialogs. The settings, the culture and the other forms are put back after each test.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Rules the jobs rest on, each on plain input: unit conversion, file names and fixed fields, the
+''' Rules the program rests on, each on plain input: unit conversion, file names and fixed fields, the
 ''' flow title of a project, the sample file's header and an undefined duration multiplier.
 ''' </summary>
 Public Class RuleTests

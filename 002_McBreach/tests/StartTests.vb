@@ -1,5 +1,5 @@
 ''' <summary>
-''' M1: the program's own start, splash screen then main window, reopening the last project.
+''' The program's own start, splash screen then main window, reopening the last project.
 ''' </summary>
 Public Class StartTests
 
